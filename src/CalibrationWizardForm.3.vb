@@ -87,7 +87,6 @@ Partial Public Class CalibrationWizardForm
         _serialPort.ReadBufferSize = 4096
         _serialPort.RtsEnable = 0
         _serialPort.DtrEnable = 0
-        _serialPort.DiscardNull = 0
         _serialPort.Handshake = 0
         _serialPort.BaudRate = 9600
         ' ISO-8859-1 maps every byte from 0 to 255 to one character and back, so bytes above 127
@@ -282,6 +281,39 @@ Partial Public Class CalibrationWizardForm
                 Next
             End If
         Next
+    End Sub
+
+    Private Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
+        ForwardStep = True
+        If InCalDialog Then
+            Select Case CalStep
+                Case CalSteps.Start
+                    If rbSkipCal.Checked Then CalMode = 0
+                    If rbOneCal.Checked Then CalMode = 1
+                    If rbTwoCal.Checked Then CalMode = 2
+                    If rbRestoreCal.Checked Then CalMode = 3
+                Case 1
+                    If CalMode = 1 Then DGauge.CalOffset = CStr(updnHighPoint.Value)
+                    If CalMode = 2 Then RefreshCalLabels()
+            End Select
+            CalStep = CalStep + 1
+            Call ShowCalStep(CalStep)
+        ElseIf MainStep = MainSteps.Finish Then
+            Close()
+        Else
+            MainStep = MainStep + 1
+            Call ShowMainStep(MainStep)
+        End If
+    End Sub
+
+    Private Sub btnBack_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBack.Click
+        ForwardStep = False
+        MainStep = MainStep - 1
+        Call ShowMainStep(MainStep)
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
+        Close()
     End Sub
 
     Private Sub ShowStepTitle(ByVal Title As String)

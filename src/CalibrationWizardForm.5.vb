@@ -254,6 +254,25 @@ Partial Public Class CalibrationWizardForm
         Loop
     End Function
 
+    Private Sub tmrRsp_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrRsp.Tick
+        tmrRsp.Stop()
+        TimeOut = True
+    End Sub
+
+    ''' <summary>
+    ''' The index into DPGUnits of the unit word of a range as CleanRange leaves it, so "0 to 100
+    ''' PSIG" gives 0 and "0 to 2 BARG" gives 4. A range with no pressure unit gives 0.
+    ''' </summary>
+    Private Function RangeToUnits(ByVal Range As String) As Integer
+        Dim tmp As String() = Split(Range, " ")
+        If tmp.Length > 3 Then
+            For Units As Integer = 0 To DPGUnits.Length - 1
+                If tmp(3).StartsWith(DPGUnits(Units), StringComparison.OrdinalIgnoreCase) Then Return Units
+            Next
+        End If
+        Return 0
+    End Function
+
     Private Sub CleanRange(ByRef Range As String, ByRef Low As String, ByRef High As String)
         Dim InputRange As String = ""
         Dim LowVal As Decimal = 0
@@ -714,6 +733,168 @@ Partial Public Class CalibrationWizardForm
         Me.ProgressBar1.Visible = False
         Me.lblTestPort.Visible = False
         GetSettings = ok
+    End Function
+
+    ''' <summary>
+    ''' Pumps messages briefly so the progress bar shows its last value before it is hidden.
+    ''' </summary>
+    Private Sub WaitForProgressBar()
+        Dim Until As Date = Date.Now.AddMilliseconds(300)
+        Do While Date.Now < Until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The index of the checked button, which is the setting's code less Offset.
+    ''' </summary>
+    Private Function CheckedCode(ByVal Offset As Integer, ByVal ParamArray Buttons() As RadioButton) As String
+        Return CStr(Array.FindIndex(Buttons, Function(Button) Button.Checked) + Offset)
+    End Function
+
+    ''' <summary>
+    ''' Writes the settings back to the gauge, the inverse of GetSettings: the RF settings of a
+    ''' wireless gauge through the modem, then each option, with the values GetSettings converted
+    ''' for display converted back into the units the gauge keeps.
+    ''' </summary>
+    Private Function SendSettings() As Boolean
+        Dim ok As Boolean = True
+        Dim ResMsg As String = "End device settings were sent successfully." 'if there is a problem, will be replaced
+        Dim rangeUnits As Integer = RangeToUnits(DGauge.Range)
+        Dim Units As Integer = CInt(Val(DGauge.ProcessUnits))
+        Dim AlarmSPHigh As Decimal = updnAASPHigh.Value
+        Dim AlarmSPLow As Decimal = AnalogSetpointLowNumeric.Value
+        Dim AlarmDeadband As Decimal = CDec(DGauge.AlarmDeadband)
+        Dim ScaleLow As Decimal = SensorLowNumeric.Value
+        Dim ScaleHigh As Decimal = SensorHighNumeric.Value
+        Dim CalOffset As Decimal = CDec(DGauge.CalOffset)
+        Dim Modem As New List(Of String())
+        Dim Settings As New List(Of String())
+        _serialPort.Open()
+        Me.ProgressBar1.Step = 4
+        Me.ProgressBar1.Maximum = 100
+        Me.ProgressBar1.Minimum = 0
+        Me.ProgressBar1.Value = 0
+        Me.ProgressBar1.Visible = True
+        Me.lblTestPort.Text = "Sending gauge settings"
+        Me.lblTestPort.Visible = True
+        Me.Refresh()
+
+        'set wireless settings (DTG-RTD-100-W, DTG-TC-K-W, DPG-409-W) in CLI mode, as hex text
+        Select Case DGauge.Type
+            Case 2, DTGTC1W, DPG4091W
+                Modem.Add({"+++", ""})
+                Modem.Add({"ATMY", Hex(CLng(updnSrcAddress.Value))})
+                Modem.Add({"ATCH", Hex(CLng(updnChannel.Value))})
+                Modem.Add({"ATID", Hex(CLng(updnPanId.Value))})
+                Modem.Add({"ATDL", Hex(CLng(updnDestAddress.Value))})
+                Modem.Add({"ATCN", ""})
+        End Select
+        For Each Setting As String() In Modem
+            If ok Then
+                Me.ProgressBar1.PerformStep()
+                ok = modem_command_set(Setting(0), Setting(1), ResMsg)
+            End If
+        Next
+        Thread.Sleep(100)
+        'force end device into RUN mode
+        _serialPort.Write(ControlChars.Cr)
+        Thread.Sleep(100)
+
+        'convert alarm setpoints back to the units the gauge keeps them in
+        Select Case Me.DGauge.Type
+            Case 1, DTGTC1, 2, DTGTC1W
+                Select Case DGauge.ProcessUnits
+                    Case "0"
+                        'convert from C to F
+                        AlarmSPHigh = AlarmSPHigh * 1.8D + 32
+                        AlarmSPLow = AlarmSPLow * 1.8D + 32
+                        AlarmDeadband = AlarmDeadband * 1.8D
+                    Case "2"
+                        'convert from kelvin to F
+                        AlarmSPHigh = AlarmSPHigh * 1.8D - 459.67D
+                        AlarmSPLow = AlarmSPLow * 1.8D - 459.67D
+                        AlarmDeadband = AlarmDeadband * 1.8D
+                    Case "3"
+                        'convert from rankine to F
+                        AlarmSPHigh = AlarmSPHigh - 459.67D
+                        AlarmSPLow = AlarmSPLow - 459.67D
+                End Select
+            Case DPG4091, DPG4091W
+                'firmware 110407 and older keeps setpoints and scale in range units
+                If Me.DGauge.Firmware.CompareTo("110407") <= 0 Then
+                    AlarmSPHigh = CDec(DPG409UnitConvert.ConvertUnits(CSng(AlarmSPHigh), Units, rangeUnits))
+                    AlarmSPLow = CDec(DPG409UnitConvert.ConvertUnits(CSng(AlarmSPLow), Units, rangeUnits))
+                    AlarmDeadband = CDec(DPG409UnitConvert.ConvertUnits(CSng(AlarmDeadband), Units, rangeUnits))
+                    ScaleLow = CDec(DPG409UnitConvert.ConvertUnits(CSng(ScaleLow), Units, rangeUnits))
+                    ScaleHigh = CDec(DPG409UnitConvert.ConvertUnits(CSng(ScaleHigh), Units, rangeUnits))
+                End If
+                CalOffset = CDec(DPG409UnitConvert.ConvertUnits(CSng(CalOffset), Units, rangeUnits))
+        End Select
+
+        Select Case DGauge.Type
+            Case 1, 2
+                'a locked probe type ("2" or "3") is kept
+                If DGauge.RTDType <> "2" And DGauge.RTDType <> "3" Then DGauge.RTDType = CheckedCode(0, RadioButton385, RadioButton392)
+                Settings.Add({"RTDT", DGauge.RTDType})
+        End Select
+        Select Case DGauge.Type
+            Case 2, DTGTC1W, DPG4091W
+                Settings.Add({"INT", CStr(cboInterval.SelectedItem)})
+        End Select
+        Select Case DGauge.Type
+            Case 1, 2, DTGTC1, DTGTC1W
+                Settings.Add({"DR", DGauge.ShowDecimalPoint})
+        End Select
+        Settings.Add({"KP", DGauge.KeyPadUnLocked})
+        Settings.Add({"BG", DGauge.BarGraphVisible})
+        Settings.Add({"BLE", CheckedCode(0, rbEpOff, rbEp60Sec, rbEp300Sec, rbEpOn)})
+        Settings.Add({"BLM", CheckedCode(0, rbBpOff, rbBp10Sec, rbBp30Sec)})
+        Settings.Add({"BLI", CheckedCode(1, rb25Percent, rb50Percent, rb75Percent, rb100Percent)})
+        Settings.Add({"AMOD", CStr(cboAnalogAlarmMode.SelectedIndex)})
+        Settings.Add({"ADM", DGauge.DisplayAlarmMode})
+        Settings.Add({"ASH", AlarmSPHigh.ToString(CultureInfo.InvariantCulture)})
+        Settings.Add({"ASL", AlarmSPLow.ToString(CultureInfo.InvariantCulture)})
+        Settings.Add({"ADB", AlarmDeadband.ToString(CultureInfo.InvariantCulture)})
+        Settings.Add({"SL", ScaleLow.ToString(CultureInfo.InvariantCulture)})
+        Settings.Add({"SH", ScaleHigh.ToString(CultureInfo.InvariantCulture)})
+        Settings.Add({"UP", CStr(cboUnits.SelectedIndex)})
+        Settings.Add({"SPC", CalOffset.ToString(CultureInfo.InvariantCulture)})
+        Select Case DGauge.Type
+            Case DPG4091, DPG4091W
+                Settings.Add({"CU", DGauge.CustomEnable})
+                Settings.Add({"CT", DGauge.CustomText})
+                Settings.Add({"CF", DGauge.CustomFactor})
+        End Select
+        Settings.Add({"OM", DGauge.OutputMode})
+        Select Case DGauge.Type
+            Case 2, DTGTC1W, DPG4091W
+                Settings.Add({"RF", If(chkDisableRF.Checked, "0", "1")})
+        End Select
+        Settings.Add({"SR", DGauge.SampleRate})
+        For Each Setting As String() In Settings
+            If ok Then
+                Me.ProgressBar1.PerformStep()
+                ok = PSoC_command_set(Setting(0), Setting(1), ResMsg)
+            End If
+        Next
+
+        _serialPort.DiscardInBuffer()
+        _serialPort.Close()
+        If ok Then
+            Me.ProgressBar1.Value = 100
+            Me.ProgressBar1.Refresh()
+            Application.DoEvents()
+        End If
+        Me.WaitForProgressBar()
+        If Not ok Then
+            MsgBox(ResMsg, MsgBoxStyle.Critical, "DTG Configuration Wizard")
+        End If
+
+        Me.ProgressBar1.Visible = False
+        Me.lblTestPort.Visible = False
+        SendSettings = ok
     End Function
 
 End Class

@@ -49,6 +49,10 @@ Partial Public Class CalibrationWizardForm
         End If
     End Sub
 
+    Private Sub updnAADBand_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles updnAADBand.ValueChanged
+        PerformDeadbandChange()
+    End Sub
+
     Private Sub updnAASPHigh_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles updnAASPHigh.ValueChanged
         If FormLoaded Then
             DGauge.AlarmSPHigh = updnAASPHigh.Value.ToString
@@ -118,6 +122,20 @@ Partial Public Class CalibrationWizardForm
 
 #Region " Output Tab Event Handlers "
 
+
+    Private Sub rbOutputMode_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbMA.CheckedChanged, rbV1.CheckedChanged, rbV2.CheckedChanged
+        If FormLoaded And CType(sender, RadioButton).Checked Then
+            ' Output modes are "0" for 4-20 mA, "1" for 0-5 V and "2" for 0-10 V.
+            DGauge.OutputMode = Array.IndexOf({rbMA, rbV1, rbV2}, sender).ToString
+            UpdateXferFunctions()
+        End If
+    End Sub
+
+    Private Sub updnScale_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SensorLowNumeric.ValueChanged, SensorHighNumeric.ValueChanged
+        If FormLoaded Then
+            UpdateXferFunctions()
+        End If
+    End Sub
 
     Private Sub rbScientific_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbScientific.CheckedChanged
         If FormLoaded Then
@@ -323,7 +341,7 @@ Partial Public Class CalibrationWizardForm
         If MainStep = MainSteps.ReadAndDisplay Then
             ' Rescaling runs only after loading and never while the custom checkbox is still being
             ' loaded.
-            If FormLoaded And Not DontProcessCustom Then
+            If FormLoaded And Not DontProcessCustom And Not IsLoadingControls Then
                 newConvFactor = updnCustomFactor.Value
                 DGauge.CustomFactor = updnCustomFactor.Value.ToString
 
@@ -342,6 +360,15 @@ Partial Public Class CalibrationWizardForm
             End If
         End If
 
+    End Sub
+
+    Private Sub btnDefaultRF_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDefaultRF.Click
+        ' The values the designer gives the RF controls.
+        updnChannel.Value = 12
+        updnPanId.Value = 16
+        updnSrcAddress.Value = 1
+        updnDestAddress.Value = 0
+        chkDisableRF.Checked = False
     End Sub
 
     Private Sub cboSampleRate_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles cboSampleRate.SelectionChangeCommitted
@@ -560,6 +587,50 @@ Partial Public Class CalibrationWizardForm
         ReadAndDisplay = 4
         Calibration = 5
         Finish = 6
+    End Enum
+
+    ''' <summary>
+    ''' DGauge.Type as waitfor_enq returns it: RTD, thermocouple (ADC) and pressure (PROC) gauges,
+    ''' each followed by its wireless model.
+    ''' </summary>
+    Public Enum GaugeTypes As Integer
+        MODBUS_RTD = 1
+        MODBUS_RTD_WIRELESS = 2
+        MODBUS_ADC = 3
+        MODBUS_ADC_WIRELESS = 4
+        PROC = 5
+        PROC_WIRELESS = 6
+    End Enum
+
+    ''' <summary>
+    ''' The same DGauge.Type numbers by probe: two RTD, two thermocouple and two pressure types.
+    ''' </summary>
+    Public Enum DeviceType As Integer
+        CoaxRTD385 = 1
+        CoaxRTD392 = 2
+        CoaxTC = 3
+        USBTC = 4
+        SITPressure = 5
+        USBPress = 6
+    End Enum
+
+    ''' <summary>
+    ''' The temperature ProcessUnits that send Celsius values: °C and kelvin.
+    ''' </summary>
+    Public Enum DeviceProcessUnits As Integer
+        degC = 0
+        degCDMA = 2
+    End Enum
+
+    ''' <summary>
+    ''' CalMode is 0 to 3 once chosen (skip, single point, two point, restore).
+    ''' </summary>
+    Public Enum CalModes As Integer
+        Undefined = -1
+    End Enum
+
+    Public Enum CalSteps As Integer
+        Start = 0
     End Enum
 
 End Class
