@@ -44,21 +44,24 @@ Friend NotInheritable Class Wizard
     Public Sub [Do](ByVal Action As Action)
         Dim Done As IAsyncResult = Form.BeginInvoke(Action)
         Dim Until As Date = Date.Now.AddSeconds(90)
-        Do Until Done.IsCompleted
+        Do Until Done.AsyncWaitHandle.WaitOne(100)
             If Date.Now > Until Then Throw New TimeoutException("The program did not finish")
-            Thread.Sleep(100)
-            Form.Invoke(New Action(AddressOf AnswerMessageBox))
+            AnswerMessageBoxes()
         Loop
         Form.EndInvoke(Done)
     End Sub
 
-    Private Sub AnswerMessageBox()
-        For Each Box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Box.Modal Then
-                Dim Text As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Messages.Add(If(Text Is Nothing, Box.Text, CStr(Text.GetValue(Box))))
-                Box.DialogResult = Answer
-            End If
+    Private Sub AnswerMessageBoxes()
+        Dim Shown() As Form
+        Try
+            Shown = Application.OpenForms.Cast(Of Form)().ToArray()
+        Catch Changed As InvalidOperationException
+            Return
+        End Try
+        For Each Box As Form In Shown.Where(Function(Open) Open.Modal)
+            Dim Text As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Messages.Add(If(Text Is Nothing, Box.Text, CStr(Text.GetValue(Box))))
+            Box.Invoke(Sub() Box.DialogResult = Answer)
         Next
     End Sub
 
@@ -91,7 +94,10 @@ Friend NotInheritable Class Wizard
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Program.IsAlive AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(AddressOf Form.Close))
+        Try
+            If Program.IsAlive Then Form.BeginInvoke(New Action(AddressOf Form.Close))
+        Catch Closed As Exception When Closed.GetType() Is GetType(ObjectDisposedException) Or Closed.GetType() Is GetType(InvalidOperationException)
+        End Try
         Program.Join(TimeSpan.FromSeconds(10))
     End Sub
 
