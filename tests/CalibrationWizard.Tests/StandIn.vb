@@ -52,6 +52,12 @@ Friend NotInheritable Class StandIn
         End Using
     End Function
 
+    ''' <summary>The values the stand-in holds for Settings.</summary>
+    Public Function Held(ByVal ParamArray Settings() As String) As Decimal()
+        ' SL and SH answer with a sentence that ends in the value.
+        Return Settings.Select(Function(Setting) Decimal.Parse(Ask(Setting).Split(" "c).Last(), Globalization.CultureInfo.InvariantCulture)).ToArray()
+    End Function
+
     ''' <summary>Stops the gauge and leaves its port in place, as a gauge switched off on its cable.</summary>
     Public Sub StopGauge()
         Gauge.Kill()

@@ -1,0 +1,99 @@
+Imports System.Reflection
+
+Public Class SendSettingsTests
+
+    <Fact>
+    Public Sub FinishSendsEachChangedOptionAndTheGaugeHoldsItInItsOwnUnits()
+        Using Gauge As New StandIn("DTGRTD100W")
+            Using Run As New Wizard()
+                Run.Next(4)
+                Dim Form As CalibrationWizardForm = Run.Form
+                Run.Do(Sub()
+                           Form.rb100Percent.Checked = True
+                           Form.rbEpOn.Checked = True
+                           Form.rbBp30Sec.Checked = True
+                           Form.chkKeypadDisable.Checked = True
+                           Form.chkBargraphDisable.Checked = True
+                           Form.chkShowDecimalPoint.Checked = False
+                           Form.rbDAlarmLatch.Checked = True
+                           Form.cboAnalogAlarmMode.SelectedIndex = 2
+                           Form.updnAASPHigh.Value = 50
+                           Form.AnalogSetpointLowNumeric.Value = 10
+                           Form.updnAADBand.Value = 5
+                           Form.rbV1.Checked = True
+                           Form.SensorLowNumeric.Value = 10
+                           Form.SensorHighNumeric.Value = 200
+                           Form.cboUnits.SelectedIndex = 1
+                           Form.RadioButton392.Checked = True
+                           Form.cboInterval.SelectedItem = "30"
+                           Form.updnChannel.Value = 20
+                           Form.updnPanId.Value = 300
+                           Form.updnSrcAddress.Value = 7
+                           Form.updnDestAddress.Value = 9
+                           Form.chkDisableRF.Checked = True
+                           ' As a user's choice in the list does.
+                           Form.cboSampleRate.SelectedIndex = 3
+                           GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.cboSampleRate, {EventArgs.Empty})
+                       End Sub)
+                Run.Next(3)
+                Assert.Equal("The DTG-RTD-100-W was successfully configured.  Disconnect the USB Cable from the Wireless Digital Temperature Gauge, then click Finish to end.", Run.Description)
+                Assert.Equal({"Finish", "True", "False"}, Run.Read(Function() {Form.btnNext.Text, CStr(Form.btnNext.Enabled), CStr(Form.btnBack.Enabled)}))
+                Run.Click(Form.btnNext)
+                Assert.True(Run.Ended())
+            End Using
+            Assert.Equal({"4", "3", "2", "0", "0", "0", "2", "2", "1", "1", "16", "1", "30", "0"},
+                         {"BLI", "BLE", "BLM", "KP", "BG", "DR", "ADM", "AMOD", "OM", "UP", "SR", "RTDT", "INT", "RF"}.Select(AddressOf Gauge.Ask).ToArray())
+            ' Alarms shown in °C reach the gauge in °F.
+            Assert.Equal({122D, 50D, 9D, 10D, 200D}, Gauge.Held("ASH", "ASL", "ADB", "SL", "SH"))
+            For Each Sent As String In {"<- ATMY 7", "<- ATCH 14", "<- ATID 12C", "<- ATDL 9", "<- ATCN"}
+                Assert.True(Gauge.Printed(Sent), Sent)
+            Next
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("1", 212, 32, 1.8)>
+    <InlineData("2", 373.15, 273.15, 1)>
+    <InlineData("3", 671.67, 491.67, 1.8)>
+    Public Sub TemperatureAlarmsAreShownInTheGaugesUnitsAndSentBackInFahrenheit(ByVal Units As String, ByVal High As Decimal, ByVal Low As Decimal, ByVal Deadband As Decimal)
+        Using Gauge As New StandIn("DTGTC1")
+            Gauge.Ask("UP " & Units)
+            Using Run As New Wizard()
+                Run.Next(4)
+                Assert.Equal({High, Low, Deadband}, Run.Read(Function() {Run.Form.updnAASPHigh.Value, Run.Form.AnalogSetpointLowNumeric.Value, Run.Form.updnAADBand.Value}))
+                Run.Next(3)
+                Assert.Contains("was successfully configured", Run.Description)
+            End Using
+            Assert.Equal({212D, 32D, 1.8D}, Gauge.Held("ASH", "ASL", "ADB"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OldPressureFirmwareGetsSetpointsAndScaleBackInRangeUnits()
+        Using Gauge As New StandIn("DPG4091", "110407")
+            Gauge.Ask("UP 4")
+            Using Run As New Wizard()
+                Run.Next(4)
+                ' The gauge holds 80, 20 and 100 PSI; shown in bar to two places.
+                Assert.Equal({5.52D, 1.38D, 6.89D}, Run.Read(Function() {Run.Form.updnAASPHigh.Value, Run.Form.AnalogSetpointLowNumeric.Value, Run.Form.SensorHighNumeric.Value}))
+                Run.Next(3)
+                Assert.Contains("was successfully configured", Run.Description)
+            End Using
+            Dim Sent() As Decimal = Gauge.Held("ASH", "ASL", "SH", "ADB")
+            Assert.Equal({80D, 20D, 100D, 10D}, Sent.Select(Function(Value) Math.Round(Value)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AGaugeThatStoppedAnsweringLeavesTheFinishStepWithBackEnabled()
+        Using Gauge As New StandIn("DTGTC1"), Run As New Wizard()
+            Run.Next(6)
+            Gauge.StopGauge()
+            Run.Next()
+            Assert.StartsWith("Unable configure end device.", Run.Description)
+            Assert.Equal({True, False}, Run.Read(Function() {Run.Form.btnBack.Enabled, Run.Form.btnNext.Enabled}))
+            Assert.StartsWith("End device failed to respond to", Run.Messages.Single())
+        End Using
+    End Sub
+
+End Class
