@@ -92,7 +92,7 @@ Module GaugeStandIn
         ElseIf Name.StartsWith("AT") AndAlso Wireless Then
             ' The modem answers with CR alone.
             If Value <> "" Then Settings(Name) = Value
-            Reply(Command, If(Value <> "" Or Name = "ATCN", "OK", Settings(Name)) & vbCr)
+            Reply(Command, If(Value <> "" Or Name = "ATCN", "OK", If(Settings.ContainsKey(Name), Settings(Name), "ERROR")) & vbCr)
         ElseIf Settings.ContainsKey(Name) And Not Name.StartsWith("AT") Then
             If Value <> "" Then
                 Settings(Name) = Value
