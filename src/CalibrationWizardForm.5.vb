@@ -835,8 +835,6 @@ Partial Public Class CalibrationWizardForm
 
         Select Case DGauge.Type
             Case 1, 2
-                'a locked probe type ("2" or "3") is kept
-                If DGauge.RTDType <> "2" And DGauge.RTDType <> "3" Then DGauge.RTDType = CheckedCode(0, RadioButton385, RadioButton392)
                 Settings.Add({"RTDT", DGauge.RTDType})
         End Select
         Select Case DGauge.Type

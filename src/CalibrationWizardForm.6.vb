@@ -123,6 +123,13 @@ Partial Public Class CalibrationWizardForm
 #Region " Output Tab Event Handlers "
 
 
+    Private Sub rbAlpha_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButton385.CheckedChanged, RadioButton392.CheckedChanged
+        ' Alpha codes are "0" for 0.00385 and "1" for 0.00392; a locked probe type ("2" or "3") is kept.
+        If FormLoaded And CType(sender, RadioButton).Checked And DGauge.RTDType <> "2" And DGauge.RTDType <> "3" Then
+            DGauge.RTDType = CheckedCode(0, RadioButton385, RadioButton392)
+        End If
+    End Sub
+
     Private Sub rbOutputMode_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbMA.CheckedChanged, rbV1.CheckedChanged, rbV2.CheckedChanged
         If FormLoaded And CType(sender, RadioButton).Checked Then
             ' Output modes are "0" for 4-20 mA, "1" for 0-5 V and "2" for 0-10 V.
@@ -301,6 +308,25 @@ Partial Public Class CalibrationWizardForm
         If FormLoaded Then
             UpdateXferFunctions()
             PerformDeadbandChange()
+        End If
+    End Sub
+
+    Private Sub cboUnits_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboUnits.SelectedIndexChanged
+        ' Without custom units the combo gives the process units, as chkCustom's off branch does.
+        ' Clearing the items leaves no selection.
+        If DGauge.CustomEnable <> "1" And cboUnits.SelectedIndex >= 0 Then
+            DGauge.ProcessUnits = cboUnits.SelectedIndex
+            FromUnits = cboUnits.SelectedIndex
+            lblSLUnits.Text = cboUnits.SelectedItem.ToString
+            lblSHUnits.Text = cboUnits.SelectedItem.ToString
+            lblDBUnits.Text = cboUnits.SelectedItem.ToString
+            lblHAUnits.Text = cboUnits.SelectedItem.ToString
+            lblLAUnits.Text = cboUnits.SelectedItem.ToString
+            If FormLoaded Then
+                UpdateXferFunctions()
+                ' While loading, the deadband is loaded after the units.
+                If Not IsLoadingControls Then PerformDeadbandChange()
+            End If
         End If
     End Sub
 

@@ -2,9 +2,9 @@ Imports System.Globalization
 
 Public Class CalibrationTests
 
-    ''' <summary>From the options screen to the calibration choice, choosing Method there.</summary>
-    Private Shared Sub Choose(ByVal Run As Wizard, ByVal Method As RadioButton)
-        Run.Next(5)
+    ''' <summary>On to the calibration choice, Steps from where the run is, choosing Method there.</summary>
+    Private Shared Sub Choose(ByVal Run As Wizard, ByVal Method As RadioButton, Optional ByVal Steps As Integer = 5)
+        Run.Next(Steps)
         Assert.Equal("Step 6.  Calibration Options", Run.Title)
         Run.Do(Sub() Method.Checked = True)
         Run.Next()
@@ -58,6 +58,22 @@ Public Class CalibrationTests
             End Using
             Dim Exchange As String = String.Join("|", Gauge.Output.SkipWhile(Function(Line) Line <> "<- TPC").Take(6))
             Assert.Matches("^<- TPC\|-> [^|]*:\|<- 0[.0]*\|-> [^|]*:\|<- 100[.0]*\|-> CALIBRATED$", Exchange)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlphaChosenOnTheOptionsScreenPicksTheOhmsTableAndReachesTheGauge()
+        Using Gauge As New StandIn("DTGRTD100")
+            Using Run As New Wizard()
+                Run.Next(4)
+                Run.Do(Sub() Run.Form.RadioButton392.Checked = True)
+                Choose(Run, Run.Form.rbTwoCal, 1)
+                Run.Next()
+                Assert.Equal({"°C  (100.00 Ohms)", "°C  (139.20 Ohms)"}, Run.Read(Function() {Run.Form.lblUnitLCPL.Text, Run.Form.lblUnitHCPL.Text}))
+                Run.Next(2)
+                Assert.Contains("was successfully configured", Run.Description)
+            End Using
+            Assert.Equal(1D, Gauge.Held("RTDT")(0))
         End Using
     End Sub
 

@@ -9,14 +9,14 @@ Public Class OptionsTests
             Run.Next(4)
             Dim Form As CalibrationWizardForm = Run.Form
             ' 4-20 mA over the gauge's scale of 0 to 100.
-            Assert.Equal({"4 mA =", "units = 6.25 × mA – 25.00", "mA = 0.16 × units + 4.00"}, Run.Read(Function() {Form.lblSLL.Text, Form.lblVMA2Unit.Text, Form.lblUnit2VMA.Text}))
+            Assert.Equal({"4 mA =", "PSI G = 6.25 × mA – 25.00", "mA = 0.16 × PSI G + 4.00"}, Run.Read(Function() {Form.lblSLL.Text, Form.lblVMA2Unit.Text, Form.lblUnit2VMA.Text}))
             Run.Do(Sub() Form.txtVMA2Unit.Text = "12")
-            Assert.Equal("mA =       50.0 units", Run.Read(Function() Form.lblVMA2UnitResult.Text))
+            Assert.Equal("mA =       50.0 PSI G", Run.Read(Function() Form.lblVMA2UnitResult.Text))
             Run.Do(Sub() Form.txtVMA2Unit.Text = "")
-            Assert.Equal({"0", "mA =      -25.0 units"}, Run.Read(Function() {Form.txtVMA2Unit.Text, Form.lblVMA2UnitResult.Text}))
+            Assert.Equal({"0", "mA =      -25.0 PSI G"}, Run.Read(Function() {Form.txtVMA2Unit.Text, Form.lblVMA2UnitResult.Text}))
             Run.Do(AddressOf Form.rbV2.PerformClick)
             Run.Do(Sub() Form.SensorHighNumeric.Value = 200)
-            Assert.Equal({"2", "0 V =", "units = 20.00 × V + 0.00"}, Run.Read(Function() {Form.DGauge.OutputMode, Form.lblSLL.Text, Form.lblVMA2Unit.Text}))
+            Assert.Equal({"2", "0 V =", "PSI G = 20.00 × V + 0.00"}, Run.Read(Function() {Form.DGauge.OutputMode, Form.lblSLL.Text, Form.lblVMA2Unit.Text}))
             ' The deadband is a share of the range high, 100 PSI.
             Assert.Equal("10", Run.Read(Function() Form.lblDB.Text))
             Run.Do(Sub() Form.updnAADBand.Value = 25)
@@ -44,6 +44,33 @@ Public Class OptionsTests
             Run.Do(Sub() Form.chkCustom.Checked = False)
             Assert.Equal("Convert output scaling and alarm values from custom units to PSI?", Run.Messages.Last())
             Assert.Equal({0D, 100D, 20D, 80D}, Run.Read(Values))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnitsChosenLabelTheValuesAndReachTheCalibrationStep()
+        Using Gauge As New StandIn("DTGTC1"), Run As New Wizard()
+            Run.Next(4)
+            Dim Form As CalibrationWizardForm = Run.Form
+            Dim Labels As Func(Of String()) = Function() {Form.lblSLUnits.Text, Form.lblSHUnits.Text, Form.lblDBUnits.Text, Form.lblHAUnits.Text, Form.lblLAUnits.Text, Form.lblVMA2Unit.Text}
+            Assert.Equal({"°C", "°C", "°C", "°C", "°C", "°C = 6.25 × mA – 25.00"}, Run.Read(Labels))
+            Run.Do(Sub() Form.cboUnits.SelectedIndex = 1)
+            Assert.Equal({"°F", "°F", "°F", "°F", "°F", "°F = 6.25 × mA – 25.00"}, Run.Read(Labels))
+            Run.Next()
+            Run.Do(Sub() Form.rbOneCal.Checked = True)
+            Run.Next()
+            Assert.Equal("°F", Run.Read(Function() Form.lblUnitHCPL.Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomUnitsConvertFromTheUnitsChosen()
+        Using Gauge As New StandIn("DPG4091"), Run As New Wizard()
+            Run.Next(4)
+            Run.Do(Sub() Run.Form.cboUnits.SelectedIndex = 4)
+            Run.Answer = DialogResult.No
+            Run.Do(Sub() Run.Form.chkCustom.Checked = True)
+            Assert.Equal({"Convert output scaling and alarm values from bar to custom units?"}, Run.Messages)
         End Using
     End Sub
 

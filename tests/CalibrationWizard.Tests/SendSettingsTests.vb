@@ -43,8 +43,8 @@ Public Class SendSettingsTests
             End Using
             Assert.Equal({"4", "3", "2", "0", "0", "0", "2", "2", "1", "1", "16", "1", "30", "0"},
                          {"BLI", "BLE", "BLM", "KP", "BG", "DR", "ADM", "AMOD", "OM", "UP", "SR", "RTDT", "INT", "RF"}.Select(AddressOf Gauge.Ask).ToArray())
-            ' Alarms shown in °C reach the gauge in °F.
-            Assert.Equal({122D, 50D, 9D, 10D, 200D}, Gauge.Held("ASH", "ASL", "ADB", "SL", "SH"))
+            ' The values are taken in the °F chosen, the gauge's own units.
+            Assert.Equal({50D, 10D, 5D, 10D, 200D}, Gauge.Held("ASH", "ASL", "ADB", "SL", "SH"))
             For Each Sent As String In {"<- ATMY 7", "<- ATCH 14", "<- ATID 12C", "<- ATDL 9", "<- ATCN"}
                 Assert.True(Gauge.Printed(Sent), Sent)
             Next
@@ -52,7 +52,7 @@ Public Class SendSettingsTests
     End Sub
 
     <Theory>
-    <InlineData("1", 212, 32, 1.8)>
+    <InlineData("0", 100, 0, 1)>
     <InlineData("2", 373.15, 273.15, 1)>
     <InlineData("3", 671.67, 491.67, 1.8)>
     Public Sub TemperatureAlarmsAreShownInTheGaugesUnitsAndSentBackInFahrenheit(ByVal Units As String, ByVal High As Decimal, ByVal Low As Decimal, ByVal Deadband As Decimal)
