@@ -515,7 +515,8 @@ Partial Public Class CalibrationWizardForm
 
 
             dDeadband = DPG409UnitConvert.ConvertUnits(CSng(dDeadband), CInt(DGauge.ProcessUnits), RangeToUnits(DGauge.Range))
-            updnAADBand.Value = CDec(CDbl(DGauge.ScaleHigh) / CDbl(DGauge.AlarmDeadband))
+            ' The spinner is the deadband as a percentage of RangeHigh, as PerformDeadbandChange reads it.
+            updnAADBand.Value = CDec(dDeadband / Val(DGauge.RangeHigh) * 100)
             DisplayDeadband(CSng(dDeadband))
         Else
             updnAADBand.Value = CDec(Val(DGauge.AlarmDeadband))

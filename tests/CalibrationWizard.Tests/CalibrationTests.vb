@@ -23,10 +23,13 @@ Public Class CalibrationTests
 
     <Theory>
     <InlineData("DTGRTD100", "UP 0", "1.5")>
-    <InlineData("DPG4091", "UP 4", "21.756")>
-    Public Sub SinglePointOffsetReachesTheGaugeInItsRangeUnits(ByVal Model As String, ByVal Units As String, ByVal Sent As String)
+    <InlineData("DPG4091", "UP 4,ADB 0.5", "21.756")>
+    Public Sub SinglePointOffsetReachesTheGaugeInItsRangeUnits(ByVal Model As String, ByVal Settings As String, ByVal Sent As String)
         Using Gauge As New StandIn(Model)
-            Gauge.Ask(Units)
+            ' In bar, the pressure gauge's deadband is 0.5 bar, within its range of 6.9 bar.
+            For Each Setting As String In Settings.Split(","c)
+                Gauge.Ask(Setting)
+            Next
             Using Run As New Wizard()
                 Choose(Run, Run.Form.rbOneCal)
                 Assert.Equal("Offset Value:", Run.Read(Function() Run.Form.lblCalPointHighL.Text))
@@ -81,6 +84,7 @@ Public Class CalibrationTests
     Public Sub TwoPointOnAPressureGaugeSendsThePointsInRangeUnits()
         Using Gauge As New StandIn("DPG4091")
             Gauge.Ask("UP 4")
+            Gauge.Ask("ADB 0.5")
             Using Run As New Wizard()
                 Choose(Run, Run.Form.rbTwoCal)
                 Run.Next()

@@ -85,6 +85,24 @@ Public Class SendSettingsTests
     End Sub
 
     <Fact>
+    Public Sub APressureDeadbandSentIsReadBackAsItsShareOfTheRange()
+        Using Gauge As New StandIn("DPG4091")
+            Using Run As New Wizard()
+                Run.Next(4)
+                Run.Do(Sub() Run.Form.updnAADBand.Value = 0.5D)
+                Run.Next(3)
+                Assert.Contains("was successfully configured", Run.Description)
+            End Using
+            Assert.Equal({0.5D}, Gauge.Held("ADB"))
+            ' Read again: 0.5 PSI of the 100 PSI range is 0.5 %.
+            Using Run As New Wizard()
+                Run.Next(4)
+                Assert.Equal({"0.5", "0.5"}, Run.Read(Function() {CStr(Run.Form.updnAADBand.Value), Run.Form.lblDB.Text}))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AGaugeThatStoppedAnsweringLeavesTheFinishStepWithBackEnabled()
         Using Gauge As New StandIn("DTGTC1"), Run As New Wizard()
             Run.Next(6)
