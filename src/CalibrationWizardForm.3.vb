@@ -28,10 +28,10 @@ Partial Public Class CalibrationWizardForm
         Dim res As Decimal
         Dim slope As Decimal
         Dim intercept As Decimal
-        ' The Decimal-to-Integer conversion here rounds to the nearest integer rather than
-        ' truncating, with halves going to the even one. With Zo 0, DegF 25 gives index 2 and DegF
-        ' 27 gives index 3.
-        LUTent = (DegF / 10) + Zo
+        ' Int rounds DegF / 10 down, so lut(LUTent) is the point at the top of the 10-degree
+        ' segment that holds DegF. With EntryPoint -330 and Zo 34, DegF 22 and DegF 27 both give
+        ' index 36, the point for 30.
+        LUTent = Int(DegF / 10) + Zo
         res = lut(LUTent)
         ' The segment runs from lut(LUTent - 1) up to lut(LUTent) over 10 degrees, so LUTent must
         ' be at least 1 and inside the array.

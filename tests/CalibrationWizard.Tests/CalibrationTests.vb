@@ -45,14 +45,17 @@ Public Class CalibrationTests
     End Sub
 
     <Theory>
-    <InlineData("0", "°C  (138.50 Ohms)")>
-    <InlineData("1", "°C  (139.20 Ohms)")>
-    Public Sub TwoPointOnAnRtdShowsTheProbeResistanceAndCalibrates(ByVal RtdType As String, ByVal HighLabel As String)
+    <InlineData("0", 100, "°C  (138.50 Ohms)")>
+    <InlineData("1", 100, "°C  (139.20 Ohms)")>
+    <InlineData("0", 13, "°C  (105.07 Ohms)")>
+    Public Sub TwoPointOnAnRtdShowsTheProbeResistanceAndCalibrates(ByVal RtdType As String, ByVal High As Decimal, ByVal HighLabel As String)
         Using Gauge As New StandIn("DTGRTD100")
             Gauge.Ask("RTDT " & RtdType)
             Using Run As New Wizard()
                 Choose(Run, Run.Form.rbTwoCal)
                 Assert.Equal("Step 7.  Two Point Calibration", Run.Title)
+                ' 13 °C is 55.4 °F, between the table's points for 50 and 60 °F.
+                Run.Do(Sub() Run.Form.updnHighPoint.Value = High)
                 Run.Next()
                 Assert.Equal({"°C  (100.00 Ohms)", HighLabel}, Run.Read(Function() {Run.Form.lblUnitLCPL.Text, Run.Form.lblUnitHCPL.Text}))
                 Assert.StartsWith("Expose RTD Probe to 0", Run.Description)
@@ -60,7 +63,7 @@ Public Class CalibrationTests
                 Assert.Contains("was successfully configured", Run.Description)
             End Using
             Dim Exchange As String = String.Join("|", Gauge.Output.SkipWhile(Function(Line) Line <> "<- TPC").Take(6))
-            Assert.Matches("^<- TPC\|-> [^|]*:\|<- 0[.0]*\|-> [^|]*:\|<- 100[.0]*\|-> CALIBRATED$", Exchange)
+            Assert.Matches("^<- TPC\|-> [^|]*:\|<- 0[.0]*\|-> [^|]*:\|<- " & High & "[.0]*\|-> CALIBRATED$", Exchange)
         End Using
     End Sub
 
