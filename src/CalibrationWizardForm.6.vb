@@ -410,7 +410,8 @@ Partial Public Class CalibrationWizardForm
 #Region " Support Functions for Form "
 
     Private Sub UpdateStaticDecPlaces()
-        Dim sldata, shdata, custfact As Long
+        Dim sldata, shdata As Long
+        Dim custfact As Decimal
 
         If FormLoaded Then
             'Need to get the data values from current decimal places because Decimal Places may be different on Class so can't use class data.
@@ -435,8 +436,8 @@ Partial Public Class CalibrationWizardForm
             ' Repeat for scale high and scale low
             sldata = SensorLowNumeric.Value * (10 ^ updnDecPlaces.Value)
             shdata = SensorHighNumeric.Value * (10 ^ updnDecPlaces.Value)
-            ' The custom factor follows the scale decimal places. If it rounds to 0, its
-            ' ValueChanged handler resets it to 1.
+            ' The custom factor's display and increment follow the scale decimal places, but its
+            ' value keeps all its decimals, so no value is rescaled by a rounded factor.
             custfact = updnCustomFactor.Value * (10 ^ updnDecPlaces.Value)
             SensorLowNumeric.DecimalPlaces = updnDecPlaces.Value
             SensorHighNumeric.DecimalPlaces = updnDecPlaces.Value

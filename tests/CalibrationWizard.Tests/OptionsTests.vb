@@ -33,14 +33,19 @@ Public Class OptionsTests
             Run.Answer = DialogResult.Yes
             Run.Do(Sub() Form.chkCustom.Checked = True)
             Assert.Equal({"Convert output scaling and alarm values from PSI to custom units?"}, Run.Messages)
-            ' Custom units are the sensor's PSI times the factor, 6.9 as shown.
-            Assert.Equal({0D, 690D, 138D, 552D}, Run.Read(Values))
+            ' Custom units are the sensor's PSI times the factor the gauge holds, 6.895.
+            Assert.Equal({0D, 689.5D, 137.9D, 551.6D}, Run.Read(Values))
             Run.Do(Sub()
                        Form.updnCustomFactor.Focus()
                        Form.updnCustomFactor.Value = 13.8D
                    End Sub)
             Assert.Equal({0D, 1380D, 276D, 1104D}, Run.Read(Values))
             Assert.Equal("138", Run.Read(Function() Form.lblDB.Text))
+            ' Fewer decimal places show the factor rounded, but leave it and the values as they are.
+            Run.Do(Sub() Form.updnDecPlaces.Value = 0)
+            Assert.Equal({0D, 1380D, 276D, 1104D, 13.8D}, Run.Read(Function() Values().Concat({Form.updnCustomFactor.Value}).ToArray()))
+            ' Back to the setting's default, which the runs after this one start from.
+            Run.Do(Sub() Form.updnDecPlaces.Value = 2)
             Run.Do(Sub() Form.chkCustom.Checked = False)
             Assert.Equal("Convert output scaling and alarm values from custom units to PSI?", Run.Messages.Last())
             Assert.Equal({0D, 100D, 20D, 80D}, Run.Read(Values))

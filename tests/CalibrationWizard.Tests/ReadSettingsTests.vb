@@ -50,7 +50,7 @@ Public Class ReadSettingsTests
                 Assert.Equal({"PSI G", "in-H2O G", "in-Hg G", "hPa G", "bar G", "mb G"}, Run.Read(Function() Form.cboUnits.Items.Cast(Of String)().ToArray()))
                 Assert.Equal({False, True, True, False}, Run.Read(Function() {Form.gbAlpha.Visible, Form.chkCustom.Checked, Form.txtUnitCustom.Visible, Form.cboUnits.Visible}))
                 Assert.Equal({"kPa", "kPa"}, Run.Read(Function() {Form.txtUnitCustom.Text, Form.lblSHUnits.Text}))
-                Assert.Equal(6.9D, Run.Read(Function() Form.updnCustomFactor.Value))
+                Assert.Equal(6.895D, Run.Read(Function() Form.updnCustomFactor.Value))
             End Using
         End Using
     End Sub
