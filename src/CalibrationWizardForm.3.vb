@@ -182,6 +182,9 @@ Partial Public Class CalibrationWizardForm
         End Select
         lblTemp.Width = 115
         lblTemp.Height = 40
+        ' The label of an earlier call is let go, so one stays however often this runs.
+        lblTemp.Name = "lblInterval"
+        If Me.gbSensorOptions.Controls.ContainsKey(lblTemp.Name) Then Me.gbSensorOptions.Controls(lblTemp.Name).Dispose()
         Me.gbSensorOptions.Controls.Add(lblTemp)
         lblTemp.Top = 59
 

@@ -224,8 +224,11 @@ Partial Public Class CalibrationWizardForm
                 ShowStepTitle("Two Point Calibration (High Point)")
 
                 Select Case DGauge.Type
-                    Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.CoaxTC, DeviceType.USBTC
+                    Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392
                         lblDescription.Text = "Expose RTD Probe to " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & ", allow temperature" & _
+                                              " to stabilize, then click Next to continue."
+                    Case DeviceType.CoaxTC, DeviceType.USBTC
+                        lblDescription.Text = "Expose Thermocouple Probe to " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & ", allow temperature" & _
                                               " to stabilize, then click Next to continue."
                     Case DeviceType.SITPressure, DeviceType.USBPress
                         lblDescription.Text = "Apply " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & " to the pressure sensor, then click" & _
