@@ -561,18 +561,24 @@ Partial Public Class CalibrationWizardForm
             Me.ProgressBar1.PerformStep()
             ok = PSoC_command_get("SL", Scale, ResMsg)
             ' The reply must hold at least four space-separated words; the fourth becomes the
-            ' scale value, and a shorter reply throws here.
+            ' scale value, and a shorter reply counts as no reply.
             ScaleArray = Split(Scale, " ")
-            Me.DGauge.ScaleLow = ScaleArray(3)
-            DebugPrintHexString(Me.DGauge.ScaleLow)
+            ok = ok And ScaleArray.Length > 3
+            If ok Then
+                Me.DGauge.ScaleLow = ScaleArray(3)
+                DebugPrintHexString(Me.DGauge.ScaleLow)
+            End If
         End If
         'get the 4-20mA high calibration point
         If ok Then
             Me.ProgressBar1.PerformStep()
             ok = PSoC_command_get("SH", Scale, ResMsg)
             ScaleArray = Split(Scale, " ")
-            Me.DGauge.ScaleHigh = ScaleArray(3)
-            DebugPrintHexString(Me.DGauge.ScaleHigh)
+            ok = ok And ScaleArray.Length > 3
+            If ok Then
+                Me.DGauge.ScaleHigh = ScaleArray(3)
+                DebugPrintHexString(Me.DGauge.ScaleHigh)
+            End If
         End If
         'get the process units
         If ok Then
