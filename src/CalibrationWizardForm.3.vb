@@ -296,7 +296,7 @@ Partial Public Class CalibrationWizardForm
                     If rbTwoCal.Checked Then CalMode = 2
                     If rbRestoreCal.Checked Then CalMode = 3
                 Case 1
-                    If CalMode = 1 Then DGauge.CalOffset = CStr(updnHighPoint.Value)
+                    If CalMode = 1 Then DGauge.CalOffset = updnHighPoint.Value.ToString(Globalization.CultureInfo.InvariantCulture)
                     If CalMode = 2 Then RefreshCalLabels()
             End Select
             CalStep = CalStep + 1

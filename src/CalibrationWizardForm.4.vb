@@ -113,8 +113,8 @@ Partial Public Class CalibrationWizardForm
                         lblCalPointLowL.Visible = False
                         updnLowPoint.Visible = False
                         lblUnitLCPL.Visible = False
-                        ' The stored offset must convert with CDec and lie within ±999999.
-                        updnHighPoint.Value = CDec(DGauge.CalOffset)
+                        ' The stored offset is kept with a decimal point and must lie within ±999999.
+                        updnHighPoint.Value = Convert.ToDecimal(DGauge.CalOffset, Globalization.CultureInfo.InvariantCulture)
                         updnHighPoint.Enabled = True
 
                         pnlCalChoice.Visible = False
@@ -513,7 +513,7 @@ Partial Public Class CalibrationWizardForm
             If CBool(DGauge.CustomEnable) Then
                 ' The stored deadband is divided by the custom factor. For example, 5 with a
                 ' factor of 2.5 shows as 2.
-                dDeadband = dDeadband / CDbl(DGauge.CustomFactor)
+                dDeadband = dDeadband / Val(DGauge.CustomFactor)
             End If
 
 

@@ -611,96 +611,97 @@ Partial Public Class CalibrationWizardForm
                     DebugPrintHexString(Me.DGauge.CustomFactor)
                 End If
         End Select
-        'adjust any real values of alarm setpoints if conversions are involved
-        Select Case Me.DGauge.Type
-            Case 1, DTGTC1, 2, DTGTC1W
-                Select Case DGauge.ProcessUnits
-                    Case "0"
-                        'convert from F to C
-                        Dim AlarmSPLowValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
-                        ' Fahrenheit to Celsius, e.g. 212 becomes (212 - 32) / 1.8 = 100.
-                        Dim AlarmSPLowValC As Decimal = (((AlarmSPLowValF - 32) / 1.8))
-                        Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValC)
-                        'convert from F to C
-                        Dim AlarmSPHighValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
-                        Dim AlarmSPHighValC As Decimal = (((AlarmSPHighValF - 32) / 1.8))
-                        Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValC)
-                        'convert from F to C
-                        Dim AlarmDeadbandValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
-                        ' A deadband is a difference, so only the 1.8 scale applies, with no 32
-                        ' offset: 18 becomes 10.
-                        Dim AlarmDeadbandValC As Decimal = ((AlarmDeadbandValF / 1.8))
-                        Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValC)
-                    Case "1"
-                        'no conversion necessary
-                    Case "2"
-                        'convert from F to kelvin
-                        Dim AlarmSPLowValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
-                        ' For a Fahrenheit input this gives kelvin, e.g. 32 becomes (32 + 459.67)
-                        ' / 1.8 = 273.15.
-                        Dim AlarmSPLowValF As Decimal = (((AlarmSPLowValK + 459.67) / 1.8))
-                        Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF)
-                        'convert from F to kelvin
-                        Dim AlarmSPHighValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
-                        Dim AlarmSPHighValF As Decimal = (((AlarmSPHighValK + 459.67) / 1.8))
-                        Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF)
-                        'convert the deadband from F degrees to kelvin degrees
-                        Dim AlarmDeadbandValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
-                        Dim AlarmDeadbandValC As Decimal = ((AlarmDeadbandValF / 1.8))
-                        Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValC)
-                    Case "3"
-                        'convert from F to rankine
-                        Dim AlarmSPLowValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
-                        ' Adding 459.67 turns Fahrenheit into Rankine, e.g. 32 becomes 491.67. The
-                        ' deadband is left as is because both scales use degrees of the same size.
-                        Dim AlarmSPLowValF As Decimal = (AlarmSPLowValR + 459.67)
-                        Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF)
-                        'convert from F to rankine
-                        Dim AlarmSPHighValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
-                        Dim AlarmSPHighValF As Decimal = (AlarmSPHighValR + 459.67)
-                        Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF)
-                End Select
-            Case DPG4091, DPG4091W
-                'Complicated process of compensating for past mistakes:
-                '- If the end device firmware is 110407 or older and the
-                'alarm setpoints are not in psi...
-                'The library functions already check for this
-                'Force the setpoints to psi, temporarily
-                If Me.DGauge.Firmware.CompareTo("110407") <= 0 Then
-                    ' CDec and CStr follow the current culture, but the cal offset below is parsed
-                    ' with the invariant culture, so a comma decimal separator is read differently
-                    ' by the two.
-                    Dim AlarmSPLowPSI As Decimal = CDec(Me.DGauge.AlarmSPLow)
-                    Dim AlarmSPLowUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmSPLowPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                    Me.DGauge.AlarmSPLow = CStr(AlarmSPLowUnits)
-                    'convert from low range units to desired units
-                    Dim AlarmSPHighPSI As Decimal = CDec(Me.DGauge.AlarmSPHigh)
-                    Dim AlarmSPHighUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmSPHighPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                    Me.DGauge.AlarmSPHigh = CStr(AlarmSPHighUnits)
-                    'convert from psi to desired units
-                    Dim AlarmDeadbandPSI As Decimal = CDec(Me.DGauge.AlarmDeadband)
-                    Dim AlarmDeadbandUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmDeadbandPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                    Me.DGauge.AlarmDeadband = CStr(AlarmDeadbandUnits)
-                    'convert scale low from psi to desired units
-                    Dim ScaleLowPSI As Decimal = CDec(Me.DGauge.ScaleLow)
-                    Dim ScaleLowUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(ScaleLowPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                    Me.DGauge.ScaleLow = CStr(ScaleLowUnits)
-                    'convert scale high from psi to desired units
-                    Dim ScaleHighPSI As Decimal = CDec(Me.DGauge.ScaleHigh)
-                    Dim ScaleHighUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(ScaleHighPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                    Me.DGauge.ScaleHigh = CStr(ScaleHighUnits)
-                End If
-                'Now the setpoints are converted from desired units based on
-                'target end device firmware revision. Convert the cal offset
-                'NOTE: CalOffset stored as PSI with no reference
-                'Stored in Reg_System_Config as "User_Offset"
-                'NOTE: CalOffset written to UPLOAD.csv as PSI with no reference
-                '"Ptg_Offset", eg, Without conversion (on download) the value
-                'will be normalized to Low_Range_Unit
-                Dim CalOffsetPSI As Decimal = Convert.ToDecimal(Me.DGauge.CalOffset, CultureInfo.InvariantCulture)
-                Dim CalOffsetUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(CalOffsetPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
-                Me.DGauge.CalOffset = CStr(CalOffsetUnits)
-        End Select
+        'adjust any real values of alarm setpoints if conversions are involved, if the reads succeeded
+        If ok Then
+            Select Case Me.DGauge.Type
+                Case 1, DTGTC1, 2, DTGTC1W
+                    Select Case DGauge.ProcessUnits
+                        Case "0"
+                            'convert from F to C
+                            Dim AlarmSPLowValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                            ' Fahrenheit to Celsius, e.g. 212 becomes (212 - 32) / 1.8 = 100.
+                            Dim AlarmSPLowValC As Decimal = (((AlarmSPLowValF - 32) / 1.8))
+                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValC, CultureInfo.InvariantCulture)
+                            'convert from F to C
+                            Dim AlarmSPHighValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValC As Decimal = (((AlarmSPHighValF - 32) / 1.8))
+                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValC, CultureInfo.InvariantCulture)
+                            'convert from F to C
+                            Dim AlarmDeadbandValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
+                            ' A deadband is a difference, so only the 1.8 scale applies, with no 32
+                            ' offset: 18 becomes 10.
+                            Dim AlarmDeadbandValC As Decimal = ((AlarmDeadbandValF / 1.8))
+                            Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValC, CultureInfo.InvariantCulture)
+                        Case "1"
+                            'no conversion necessary
+                        Case "2"
+                            'convert from F to kelvin
+                            Dim AlarmSPLowValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                            ' For a Fahrenheit input this gives kelvin, e.g. 32 becomes (32 + 459.67)
+                            ' / 1.8 = 273.15.
+                            Dim AlarmSPLowValF As Decimal = (((AlarmSPLowValK + 459.67) / 1.8))
+                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF, CultureInfo.InvariantCulture)
+                            'convert from F to kelvin
+                            Dim AlarmSPHighValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValF As Decimal = (((AlarmSPHighValK + 459.67) / 1.8))
+                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF, CultureInfo.InvariantCulture)
+                            'convert the deadband from F degrees to kelvin degrees
+                            Dim AlarmDeadbandValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
+                            Dim AlarmDeadbandValC As Decimal = ((AlarmDeadbandValF / 1.8))
+                            Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValC, CultureInfo.InvariantCulture)
+                        Case "3"
+                            'convert from F to rankine
+                            Dim AlarmSPLowValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                            ' Adding 459.67 turns Fahrenheit into Rankine, e.g. 32 becomes 491.67. The
+                            ' deadband is left as is because both scales use degrees of the same size.
+                            Dim AlarmSPLowValF As Decimal = (AlarmSPLowValR + 459.67)
+                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF, CultureInfo.InvariantCulture)
+                            'convert from F to rankine
+                            Dim AlarmSPHighValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValF As Decimal = (AlarmSPHighValR + 459.67)
+                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF, CultureInfo.InvariantCulture)
+                    End Select
+                Case DPG4091, DPG4091W
+                    'Complicated process of compensating for past mistakes:
+                    '- If the end device firmware is 110407 or older and the
+                    'alarm setpoints are not in psi...
+                    'The library functions already check for this
+                    'Force the setpoints to psi, temporarily
+                    If Me.DGauge.Firmware.CompareTo("110407") <= 0 Then
+                        ' The gauge's numbers have a decimal point whatever the PC's regional settings,
+                        ' and are kept so, as LoadCommonControls reads them.
+                        Dim AlarmSPLowPSI As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                        Dim AlarmSPLowUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmSPLowPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                        Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowUnits, CultureInfo.InvariantCulture)
+                        'convert from low range units to desired units
+                        Dim AlarmSPHighPSI As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                        Dim AlarmSPHighUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmSPHighPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                        Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighUnits, CultureInfo.InvariantCulture)
+                        'convert from psi to desired units
+                        Dim AlarmDeadbandPSI As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
+                        Dim AlarmDeadbandUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(AlarmDeadbandPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                        Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandUnits, CultureInfo.InvariantCulture)
+                        'convert scale low from psi to desired units
+                        Dim ScaleLowPSI As Decimal = Convert.ToDecimal(Me.DGauge.ScaleLow, CultureInfo.InvariantCulture)
+                        Dim ScaleLowUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(ScaleLowPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                        Me.DGauge.ScaleLow = Convert.ToString(ScaleLowUnits, CultureInfo.InvariantCulture)
+                        'convert scale high from psi to desired units
+                        Dim ScaleHighPSI As Decimal = Convert.ToDecimal(Me.DGauge.ScaleHigh, CultureInfo.InvariantCulture)
+                        Dim ScaleHighUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(ScaleHighPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                        Me.DGauge.ScaleHigh = Convert.ToString(ScaleHighUnits, CultureInfo.InvariantCulture)
+                    End If
+                    'Now the setpoints are converted from desired units based on
+                    'target end device firmware revision. Convert the cal offset
+                    'NOTE: CalOffset stored as PSI with no reference
+                    'Stored in Reg_System_Config as "User_Offset"
+                    'NOTE: CalOffset written to UPLOAD.csv as PSI with no reference
+                    '"Ptg_Offset", eg, Without conversion (on download) the value
+                    'will be normalized to Low_Range_Unit
+                    Dim CalOffsetPSI As Decimal = Convert.ToDecimal(Me.DGauge.CalOffset, CultureInfo.InvariantCulture)
+                    Dim CalOffsetUnits As Decimal = DPG409UnitConvert.ConvertUnits(CSng(CalOffsetPSI), rangeUnits, CInt(Me.DGauge.ProcessUnits))
+                    Me.DGauge.CalOffset = Convert.ToString(CalOffsetUnits, CultureInfo.InvariantCulture)
+            End Select
+        End If
 
         'get output mode
         If ok Then
@@ -771,10 +772,10 @@ Partial Public Class CalibrationWizardForm
         Dim Units As Integer = CInt(Val(DGauge.ProcessUnits))
         Dim AlarmSPHigh As Decimal = updnAASPHigh.Value
         Dim AlarmSPLow As Decimal = AnalogSetpointLowNumeric.Value
-        Dim AlarmDeadband As Decimal = CDec(DGauge.AlarmDeadband)
+        Dim AlarmDeadband As Decimal = Convert.ToDecimal(DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
         Dim ScaleLow As Decimal = SensorLowNumeric.Value
         Dim ScaleHigh As Decimal = SensorHighNumeric.Value
-        Dim CalOffset As Decimal = CDec(DGauge.CalOffset)
+        Dim CalOffset As Decimal = Convert.ToDecimal(DGauge.CalOffset, CultureInfo.InvariantCulture)
         Dim Modem As New List(Of String())
         Dim Settings As New List(Of String())
         _serialPort.Open()

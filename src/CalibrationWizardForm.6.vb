@@ -42,7 +42,7 @@ Partial Public Class CalibrationWizardForm
             Else
                 ' Other types store the raw spin value and keep the units label beside the spin
                 ' box instead of the deadband label.
-                DGauge.AlarmDeadband = updnAADBand.Value.ToString
+                DGauge.AlarmDeadband = updnAADBand.Value.ToString(CultureInfo.InvariantCulture)
                 lblDBUnits.Top = updnAADBand.Top
                 lblDBUnits.Left = updnAADBand.Right + 1
             End If
@@ -194,7 +194,7 @@ Partial Public Class CalibrationWizardForm
 
     Private Sub DisplayDeadband(ByVal value As Single)
         Dim tempStr As String = ""
-        tempStr = Convert.ToString(value)
+        tempStr = Convert.ToString(value, CultureInfo.InvariantCulture)
         ' While loading, the stored device value is shown and left untouched. Otherwise the new
         ' value is displayed and written back.
         If IsLoadingControls Then
@@ -369,7 +369,7 @@ Partial Public Class CalibrationWizardForm
             ' loaded.
             If FormLoaded And Not DontProcessCustom And Not IsLoadingControls Then
                 newConvFactor = updnCustomFactor.Value
-                DGauge.CustomFactor = updnCustomFactor.Value.ToString
+                DGauge.CustomFactor = updnCustomFactor.Value.ToString(CultureInfo.InvariantCulture)
 
                 'Adjust Data
                 UnitConversionFlag = True

@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.Reflection
 
 Public Class SendSettingsTests
@@ -52,19 +53,26 @@ Public Class SendSettingsTests
     End Sub
 
     <Theory>
-    <InlineData("0", 100, 0, 1)>
-    <InlineData("2", 373.15, 273.15, 1)>
-    <InlineData("3", 671.67, 491.67, 1.8)>
-    Public Sub TemperatureAlarmsAreShownInTheGaugesUnitsAndSentBackInFahrenheit(ByVal Units As String, ByVal High As Decimal, ByVal Low As Decimal, ByVal Deadband As Decimal)
+    <InlineData("0", 100, 0, 1, "")>
+    <InlineData("2", 373.15, 273.15, 1, "")>
+    <InlineData("3", 671.67, 491.67, 1.8, "de-DE")>
+    Public Sub TemperatureAlarmsAreShownInTheGaugesUnitsAndSentBackInFahrenheit(ByVal Units As String, ByVal High As Decimal, ByVal Low As Decimal, ByVal Deadband As Decimal, ByVal Culture As String)
         Using Gauge As New StandIn("DTGTC1")
             Gauge.Ask("UP " & Units)
-            Using Run As New Wizard()
-                Run.Next(4)
-                Assert.Equal({High, Low, Deadband}, Run.Read(Function() {Run.Form.updnAASPHigh.Value, Run.Form.AnalogSetpointLowNumeric.Value, Run.Form.updnAADBand.Value}))
-                Run.Next(3)
-                Assert.Contains("was successfully configured", Run.Description)
-            End Using
-            Assert.Equal({212D, 32D, 1.8D}, Gauge.Held("ASH", "ASL", "ADB"))
+            Gauge.Ask("SPC 0.5")
+            ' The program runs with the PC's regional settings; de-DE uses a decimal comma.
+            CultureInfo.DefaultThreadCurrentCulture = New CultureInfo(Culture)
+            Try
+                Using Run As New Wizard()
+                    Run.Next(4)
+                    Assert.Equal({High, Low, Deadband}, Run.Read(Function() {Run.Form.updnAASPHigh.Value, Run.Form.AnalogSetpointLowNumeric.Value, Run.Form.updnAADBand.Value}))
+                    Run.Next(3)
+                    Assert.Contains("was successfully configured", Run.Description)
+                End Using
+            Finally
+                CultureInfo.DefaultThreadCurrentCulture = Nothing
+            End Try
+            Assert.Equal({212D, 32D, 1.8D, 0.5D}, Gauge.Held("ASH", "ASL", "ADB", "SPC"))
         End Using
     End Sub
 
@@ -81,6 +89,33 @@ Public Class SendSettingsTests
             End Using
             Dim Sent() As Decimal = Gauge.Held("ASH", "ASL", "SH", "ADB")
             Assert.Equal({80D, 20D, 100D, 10D}, Sent.Select(Function(Value) Math.Round(Value)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACommaDecimalPcReadsAndSendsTheGaugesFractionsAsTheyAre()
+        Using Gauge As New StandIn("DPG4091", "110407")
+            For Each Setting As String In {"ASH 80.5", "ADB 0.5", "CU 1", "CF 2.5"}
+                Gauge.Ask(Setting)
+            Next
+            CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("de-DE")
+            Try
+                Using Run As New Wizard()
+                    Run.Next(4)
+                    ' The deadband of 0.5 custom units is 0.2 PSI, 0.2 % of the range.
+                    Assert.Equal({80.5D, 0.2D}, Run.Read(Function() {Run.Form.updnAASPHigh.Value, Run.Form.updnAADBand.Value}))
+                    Run.Do(Sub()
+                               Run.Form.updnCustomFactor.Focus()
+                               Run.Form.updnCustomFactor.Value = 5.5D
+                           End Sub)
+                    Assert.Equal("1.1", Run.Read(Function() Run.Form.lblDB.Text))
+                    Run.Next(3)
+                    Assert.Contains("was successfully configured", Run.Description)
+                End Using
+            Finally
+                CultureInfo.DefaultThreadCurrentCulture = Nothing
+            End Try
+            Assert.Equal({177.1D, 1.1D, 5.5D}, Gauge.Held("ASH", "ADB", "CF"))
         End Using
     End Sub
 
