@@ -64,16 +64,16 @@ Partial Public Class CalibrationWizardForm
 
         ' NumericUpDown throws when Value is set outside Minimum..Maximum, so these limits are
         ' widened before any gauge value is loaded into them.
-        SensorLowNumeric.Minimum = -2147483520
-        SensorLowNumeric.Maximum = 2147483520
-        SensorHighNumeric.Minimum = -2147483520
-        SensorHighNumeric.Maximum = 2147483520
-        AnalogSetpointLowNumeric.Minimum = -2147483520
-        AnalogSetpointLowNumeric.Maximum = 2147483520
-        updnAASPHigh.Minimum = -2147483520
-        updnAASPHigh.Maximum = 2147483520
-        ' The custom factor is held to plus or minus CUSTOM_FACTOR_MAX, which is 500.
-        updnCustomFactor.Minimum = -CUSTOM_FACTOR_MAX
+        SensorLowNumeric.Minimum = PSOC_FLOAT_MIN
+        SensorLowNumeric.Maximum = PSOC_FLOAT_MAX
+        SensorHighNumeric.Minimum = PSOC_FLOAT_MIN
+        SensorHighNumeric.Maximum = PSOC_FLOAT_MAX
+        AnalogSetpointLowNumeric.Minimum = PSOC_FLOAT_MIN
+        AnalogSetpointLowNumeric.Maximum = PSOC_FLOAT_MAX
+        updnAASPHigh.Minimum = PSOC_FLOAT_MIN
+        updnAASPHigh.Maximum = PSOC_FLOAT_MAX
+        ' The custom factor is held between CUSTOM_FACTOR_MIN and CUSTOM_FACTOR_MAX, -500 and 500.
+        updnCustomFactor.Minimum = CUSTOM_FACTOR_MIN
         updnCustomFactor.Maximum = CUSTOM_FACTOR_MAX
 
         Me.Show()
@@ -482,7 +482,7 @@ Partial Public Class CalibrationWizardForm
 
                 'Start calibration process.
                 CalMode = CalModes.Undefined
-                CalStep = 0
+                CalStep = CalSteps.Start
                 InCalDialog = True
                 Call ShowCalStep(CalSteps.Start)
 

@@ -58,7 +58,7 @@ Partial Public Class CalibrationWizardForm
                 CachedText = "Pressure"
         End Select
         Select Case iStep
-            Case 0 'Select calibration method
+            Case CalSteps.Start 'Select calibration method
                 ShowStepTitle("Calibration Options")
                 ShortDescription()
                 lblDescription.TextAlign = System.Drawing.ContentAlignment.TopLeft

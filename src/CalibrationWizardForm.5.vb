@@ -76,7 +76,7 @@ Partial Public Class CalibrationWizardForm
             'establish sync on the serial bus
             _serialPort.Write(ControlChars.Cr)
             ' Gives the device 500 ms after the sync carriage return before the enquiry is sent.
-            System.Threading.Thread.Sleep(CUSTOM_FACTOR_MAX)
+            System.Threading.Thread.Sleep(500)
             'send an enquire command
             _serialPort.Write("enq" + ControlChars.Cr)
             DGauge.Type = waitfor_enq()
@@ -85,7 +85,7 @@ Partial Public Class CalibrationWizardForm
             _serialPort.Close()
             If DGauge.Type > 0 Then
                 'get the USB serial number if we have a USB device
-                If DGauge.Type = 5 Or DGauge.Type = 6 Then
+                If DGauge.Type = DPG4091 Or DGauge.Type = DPG4091W Then
                     If ReadUSBSerialNumber(serialNumber, _serialPort.PortName) = True Then
                         DGauge.USBSerialNumber = serialNumber
                         FindPSoC = True
@@ -310,7 +310,7 @@ Partial Public Class CalibrationWizardForm
         ' The first byte must arrive within 500 ms. After that the timer restarts at 100 ms with
         ' each chunk, so reading ends 100 ms after the last data. ReadExisting keeps every byte,
         ' with no filtering.
-        tmrRsp.Interval = CUSTOM_FACTOR_MAX
+        tmrRsp.Interval = 500
         tmrRsp.Start()
         TimeOut = False
         'read bytes from the serial until time is up
@@ -344,19 +344,19 @@ Partial Public Class CalibrationWizardForm
                 Case "DTGRTD100"
                     DGauge.Name = "DTG-RTD-100"
                     DGauge.Usage = "Digital Temperature Gauge"
-                    waitfor_enq = 1
+                    waitfor_enq = DTGRTD1
                 Case "DTGRTD100W"
                     DGauge.Name = "DTG-RTD-100-W"
                     DGauge.Usage = "Wireless Digital Temperature Gauge"
-                    waitfor_enq = 2
+                    waitfor_enq = DTGRTD1W
                 Case "DTGRTD100BT"
                     DGauge.Name = "MDS-DTM-RTD"
                     DGauge.Usage = "Digital Temperature Meter"
-                    waitfor_enq = 1
+                    waitfor_enq = DTGRTD1
                 Case "DTGRTD100BTW"
                     DGauge.Name = "MDS-DTM-RTD-W"
                     DGauge.Usage = "Wireless Digital Temperature Meter"
-                    waitfor_enq = 2
+                    waitfor_enq = DTGRTD1W
                 Case "DTGTC1"
                     DGauge.Name = "DTG-TC-K"
                     DGauge.Usage = "Digital Temperature Gauge"
@@ -403,12 +403,12 @@ Partial Public Class CalibrationWizardForm
         _serialPort.Open()
         'set the progress bar to read all parameters
         Select Case DGauge.Type
-            Case 1, DTGTC1
+            Case DTGRTD1, DTGTC1
                 ' Step sizes are set so the wired RTD and thermocouple reads total exactly 100,
                 ' which is 20 steps of 5. Wireless types add six modem steps and pressure types
                 ' add three custom-unit steps, so they pass 100 and PerformStep stops at Maximum.
                 Me.ProgressBar1.Step = 5
-            Case 2, DTGTC1W
+            Case DTGRTD1W, DTGTC1W
                 Me.ProgressBar1.Step = 4
             Case DPG4091
                 Me.ProgressBar1.Step = 5
@@ -433,7 +433,7 @@ Partial Public Class CalibrationWizardForm
         Select Case DGauge.Type
             ' Only wireless models enter the modem command mode. A failure here leaves ok False
             ' and skips every gauge read below.
-            Case 2, DTGTC1W, DPG4091W
+            Case DTGRTD1W, DTGTC1W, DPG4091W
                 'enter CLI mode
                 Me.ProgressBar1.PerformStep()
                 ok = modem_command_set("+++", "", ResMsg)
@@ -479,7 +479,7 @@ Partial Public Class CalibrationWizardForm
         If ok Then
             Me.ProgressBar1.PerformStep()
             Select Case DGauge.Type
-                Case 1, 2
+                Case DTGRTD1, DTGRTD1W
                     ok = PSoC_command_get("RTDT", Me.DGauge.RTDType, ResMsg)
                 Case DTGTC1, DTGTC1W
                     ok = PSoC_command_get("TCTYPE", Me.DGauge.TcType, ResMsg)
@@ -489,7 +489,7 @@ Partial Public Class CalibrationWizardForm
         If ok Then
             Me.ProgressBar1.PerformStep()
             Select Case DGauge.Type
-                Case 2, DTGTC1W, DPG4091W
+                Case DTGRTD1W, DTGTC1W, DPG4091W
                     ok = PSoC_command_get("INT", Me.DGauge.Interval, ResMsg)
             End Select
         End If
@@ -497,7 +497,7 @@ Partial Public Class CalibrationWizardForm
         If ok Then
             Me.ProgressBar1.PerformStep()
             Select Case DGauge.Type
-                Case 1, 2, DTGTC1, DTGTC1W
+                Case DTGRTD1, DTGRTD1W, DTGTC1, DTGTC1W
                     ok = PSoC_command_get("DR", Me.DGauge.ShowDecimalPoint, ResMsg)
                 ' Pressure gauges have no decimal-point read but still take the progress step.
                 Case DPG4091, DPG4091W
@@ -614,7 +614,7 @@ Partial Public Class CalibrationWizardForm
         'adjust any real values of alarm setpoints if conversions are involved, if the reads succeeded
         If ok Then
             Select Case Me.DGauge.Type
-                Case 1, DTGTC1, 2, DTGTC1W
+                Case DTGRTD1, DTGTC1, DTGRTD1W, DTGTC1W
                     Select Case DGauge.ProcessUnits
                         Case "0"
                             'convert from F to C
@@ -790,7 +790,7 @@ Partial Public Class CalibrationWizardForm
 
         'set wireless settings (DTG-RTD-100-W, DTG-TC-K-W, DPG-409-W) in CLI mode, as hex text
         Select Case DGauge.Type
-            Case 2, DTGTC1W, DPG4091W
+            Case DTGRTD1W, DTGTC1W, DPG4091W
                 Modem.Add({"+++", ""})
                 Modem.Add({"ATMY", Hex(CLng(updnSrcAddress.Value))})
                 Modem.Add({"ATCH", Hex(CLng(updnChannel.Value))})
@@ -811,7 +811,7 @@ Partial Public Class CalibrationWizardForm
 
         'convert alarm setpoints back to the units the gauge keeps them in
         Select Case Me.DGauge.Type
-            Case 1, DTGTC1, 2, DTGTC1W
+            Case DTGRTD1, DTGTC1, DTGRTD1W, DTGTC1W
                 Select Case DGauge.ProcessUnits
                     Case "0"
                         'convert from C to F
@@ -841,15 +841,15 @@ Partial Public Class CalibrationWizardForm
         End Select
 
         Select Case DGauge.Type
-            Case 1, 2
+            Case DTGRTD1, DTGRTD1W
                 Settings.Add({"RTDT", DGauge.RTDType})
         End Select
         Select Case DGauge.Type
-            Case 2, DTGTC1W, DPG4091W
+            Case DTGRTD1W, DTGTC1W, DPG4091W
                 Settings.Add({"INT", CStr(cboInterval.SelectedItem)})
         End Select
         Select Case DGauge.Type
-            Case 1, 2, DTGTC1, DTGTC1W
+            Case DTGRTD1, DTGRTD1W, DTGTC1, DTGTC1W
                 Settings.Add({"DR", DGauge.ShowDecimalPoint})
         End Select
         Settings.Add({"KP", DGauge.KeyPadUnLocked})
@@ -874,7 +874,7 @@ Partial Public Class CalibrationWizardForm
         End Select
         Settings.Add({"OM", DGauge.OutputMode})
         Select Case DGauge.Type
-            Case 2, DTGTC1W, DPG4091W
+            Case DTGRTD1W, DTGTC1W, DPG4091W
                 Settings.Add({"RF", If(chkDisableRF.Checked, "0", "1")})
         End Select
         Settings.Add({"SR", DGauge.SampleRate})

@@ -16,7 +16,7 @@ Partial Public Class CalibrationWizardForm
         Dim Deadband As Decimal
 
         If FormLoaded Then
-            If DGauge.Type = 5 Or DGauge.Type = 6 Then
+            If DGauge.Type = DPG4091 Or DGauge.Type = DPG4091W Then
                 ' Get current Deadband
                 Deadband = Convert.ToDecimal(updnAADBand.Value, CultureInfo.InvariantCulture) / 100.0 * Convert.ToDecimal(DGauge.RangeHigh, CultureInfo.InvariantCulture)
 
@@ -238,7 +238,7 @@ Partial Public Class CalibrationWizardForm
             lblCustomDescription.Visible = True
 
             'Convert scale factors and alarm setpoints
-            If (DGauge.Type = 5 Or DGauge.Type = 6) And Not DontProcessCustom Then
+            If (DGauge.Type = DPG4091 Or DGauge.Type = DPG4091W) And Not DontProcessCustom Then
                 If MsgBox("Convert output scaling and alarm values from " & DPGUnits(FromUnits) & _
                     " to custom units?", MsgBoxStyle.YesNo, "Unit Conversion") = MsgBoxResult.Yes Then
 
@@ -283,7 +283,7 @@ Partial Public Class CalibrationWizardForm
             lblCustomDescription.Visible = False
 
             'Convert scale factors and alarm setpoints
-            If (DGauge.Type = 5 Or DGauge.Type = 6) And Not DontProcessCustom Then
+            If (DGauge.Type = DPG4091 Or DGauge.Type = DPG4091W) And Not DontProcessCustom Then
                 If MsgBox("Convert output scaling and alarm values from custom units to " & DPGUnits(FromUnits) & _
                     "?", MsgBoxStyle.YesNo, "Unit Conversion") = MsgBoxResult.Yes Then
                     UnitConversionFlag = True
