@@ -47,7 +47,7 @@ Partial Public Class CalibrationWizardForm
 
 #Region "Form Load"
 
-    Private Sub Dialog1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CalibrationWizardForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ShrinkMe()
 
@@ -163,30 +163,30 @@ Partial Public Class CalibrationWizardForm
 
         ' The interval text depends on gauge type: 0.375 for the MODBUS types and 0.382 for the
         ' PROC types. Any other type gets no value appended.
-        Dim lblTemp As New Label
-        lblTemp.AutoSize = False
-        lblTemp.Text = "With external power, interval is always "
+        Dim lblInterval As New Label
+        lblInterval.AutoSize = False
+        lblInterval.Text = "With external power, interval is always "
         Select Case DGauge.Type
             Case GaugeTypes.MODBUS_ADC
-                lblTemp.Text = lblTemp.Text & "0.375"
+                lblInterval.Text = lblInterval.Text & "0.375"
             Case GaugeTypes.MODBUS_RTD
-                lblTemp.Text = lblTemp.Text & "0.375"
+                lblInterval.Text = lblInterval.Text & "0.375"
             Case GaugeTypes.MODBUS_ADC_WIRELESS
-                lblTemp.Text = lblTemp.Text & "0.375"
+                lblInterval.Text = lblInterval.Text & "0.375"
             Case GaugeTypes.MODBUS_RTD_WIRELESS
-                lblTemp.Text = lblTemp.Text & "0.375"
+                lblInterval.Text = lblInterval.Text & "0.375"
             Case GaugeTypes.PROC
-                lblTemp.Text = lblTemp.Text & "0.382"
+                lblInterval.Text = lblInterval.Text & "0.382"
             Case GaugeTypes.PROC_WIRELESS
-                lblTemp.Text = lblTemp.Text & "0.382"
+                lblInterval.Text = lblInterval.Text & "0.382"
         End Select
-        lblTemp.Width = 115
-        lblTemp.Height = 40
+        lblInterval.Width = 115
+        lblInterval.Height = 40
         ' The label of an earlier call is let go, so one stays however often this runs.
-        lblTemp.Name = "lblInterval"
-        If Me.gbSensorOptions.Controls.ContainsKey(lblTemp.Name) Then Me.gbSensorOptions.Controls(lblTemp.Name).Dispose()
-        Me.gbSensorOptions.Controls.Add(lblTemp)
-        lblTemp.Top = 59
+        lblInterval.Name = "lblInterval"
+        If Me.gbSensorOptions.Controls.ContainsKey(lblInterval.Name) Then Me.gbSensorOptions.Controls(lblInterval.Name).Dispose()
+        Me.gbSensorOptions.Controls.Add(lblInterval)
+        lblInterval.Top = 59
 
         ' Position alpha options next to data interval label:
         gbAlpha.Top = 100
@@ -252,8 +252,8 @@ Partial Public Class CalibrationWizardForm
 #Region "Functions and Subs for Moving Through the Wizard"
 
     Private Sub GetUSBSerialPorts()
-        Dim D1SerialPort As String
-        Dim D1Name As String
+        Dim DeviceID As String
+        Dim PnPQuery As String
         ' Cleared first because this runs on load and again on entering Verify via Back and on
         ' entering EstablishLink, so ports are not listed twice.
         USBSerialPorts.Clear()
@@ -261,16 +261,16 @@ Partial Public Class CalibrationWizardForm
             "Select * from Win32_USBControllerDevice")
         Dim collection As ManagementObjectCollection = searcher.Get()
         For Each device As ManagementObject In collection
-            Dim temp As String
+            Dim Dependent As String
             ' Dependent is a WMI object path ending in DeviceID="..."; once the quotes are
             ' removed, everything after the first '=' is the device ID.
-            temp = device("Dependent").ToString.Replace("""", "")
-            D1SerialPort = temp.Substring(temp.IndexOf("=") + 1)
+            Dependent = device("Dependent").ToString.Replace("""", "")
+            DeviceID = Dependent.Substring(Dependent.IndexOf("=") + 1)
             ' Single quotes are escaped because the ID sits inside a single-quoted WQL literal.
-            D1Name = "Select * From Win32_PnPEntity Where DeviceID = '" & D1SerialPort.Replace("'", "\'") & "'"
+            PnPQuery = "Select * From Win32_PnPEntity Where DeviceID = '" & DeviceID.Replace("'", "\'") & "'"
             ' Only devices on the FTDI bus driver are examined; all other USB devices are skipped.
-            If D1SerialPort.Contains("FTDIBUS") Then
-                Dim searcher2 As New ManagementObjectSearcher(D1Name)
+            If DeviceID.Contains("FTDIBUS") Then
+                Dim searcher2 As New ManagementObjectSearcher(PnPQuery)
 
                 Dim collection2 As ManagementObjectCollection = searcher2.Get
                 For Each device2 As ManagementObject In collection2

@@ -9,12 +9,12 @@ Partial Public Class CalibrationWizardForm
     ''' </summary>
     Private Sub ShowCalStep(ByRef iStep As Integer)
         Dim sCalrsp As String = "End device settings were read successfully."
-        ' Static locals keep their value between calls on this form. CachedString is set only in
+        ' Static locals keep their value between calls on this form. Quantity is set only in
         ' step 0 and read in step 1, so step 1 relies on step 0 having run first.
-        Static CachedString As String = ""
-        Static CachedText As String = ""
+        Static Quantity As String = ""
+        Static SensorName As String = ""
         ' The range index is needed only for the pressure unit conversions in steps 3 and 4.
-        Dim sngRngNum As Integer = RangeToUnits(DGauge.Range)
+        Dim RangeUnits As Integer = RangeToUnits(DGauge.Range)
         With pnlCalPoints
             .Left = 100
             .Top = 43
@@ -46,16 +46,16 @@ Partial Public Class CalibrationWizardForm
         End Select
         Select Case DGauge.Type
             Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392
-                CachedText = "RTD Probe"
+                SensorName = "RTD Probe"
             Case DeviceType.CoaxTC, DeviceType.USBTC
-                CachedText = "Thermocouple Probe"
+                SensorName = "Thermocouple Probe"
             Case DeviceType.SITPressure, DeviceType.USBPress
                 If DGauge.CustomEnable = "0" Then
-                    CachedText = DPGUnits(CInt(DGauge.ProcessUnits))
+                    SensorName = DPGUnits(CInt(DGauge.ProcessUnits))
                 Else
-                    CachedText = DGauge.CustomText
+                    SensorName = DGauge.CustomText
                 End If
-                CachedText = "Pressure"
+                SensorName = "Pressure"
         End Select
         Select Case iStep
             Case CalSteps.Start 'Select calibration method
@@ -83,14 +83,14 @@ Partial Public Class CalibrationWizardForm
                                 lblUnitHCPL.Text = "°F"
                                 lblUnitLCPL.Text = "°F"
                         End Select
-                        CachedString = "temperature"
+                        Quantity = "temperature"
                     Case DeviceType.SITPressure, DeviceType.USBPress
                         If DGauge.CustomEnable = "1" Then
                             CalUnits = DGauge.CustomText
                         Else
                             CalUnits = DPGUnits(CInt(DGauge.ProcessUnits))
                         End If
-                        CachedString = "pressure"
+                        Quantity = "pressure"
                 End Select
                 ' These lines overwrite the unit labels set above. For a device type not listed,
                 ' CalUnits keeps whatever value it held before.
@@ -105,9 +105,9 @@ Partial Public Class CalibrationWizardForm
                     Case 1  ' Single point calibration
                         ShowStepTitle("Single Point (Offset) Calibration")
 
-                        gbCalibrate.Text = "Single Point " & CachedText & " Calibration"
+                        gbCalibrate.Text = "Single Point " & SensorName & " Calibration"
                         lblDescription.Text = "Choose or enter the value corresponding to the " & _
-                                              CachedString & " in " & CalUnits & " by which you would like to raise or lower the " & CachedString & " reading."
+                                              Quantity & " in " & CalUnits & " by which you would like to raise or lower the " & Quantity & " reading."
 
                         lblCalPointHighL.Text = "Offset Value:"
                         lblCalPointLowL.Visible = False
@@ -123,7 +123,7 @@ Partial Public Class CalibrationWizardForm
                         Call RefreshCalLabels()
                         ShowStepTitle("Two Point Calibration")
 
-                        gbCalibrate.Text = "Two Point " & CachedText & " Calibration"
+                        gbCalibrate.Text = "Two Point " & SensorName & " Calibration"
                         lblDescription.Text = "Choose or enter upper and lower calibration points in " & CalUnits & " that you would like to use for this calibration."
 
                         pnlCalChoice.Visible = False
@@ -215,7 +215,7 @@ Partial Public Class CalibrationWizardForm
                     Case DeviceType.SITPressure, DeviceType.USBPress
                         ' The pressure point is passed through ConvertUnits with the process units
                         ' and the range index before it is sent.
-                        Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalLoPSIG), CInt(DGauge.ProcessUnits), sngRngNum)).ToString(Globalization.CultureInfo.InvariantCulture), ":")
+                        Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalLoPSIG), CInt(DGauge.ProcessUnits), RangeUnits)).ToString(Globalization.CultureInfo.InvariantCulture), ":")
                 End Select
                 _serialPort.Close()
                 Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -247,7 +247,7 @@ Partial Public Class CalibrationWizardForm
                             Call PSoC_Cal_Command(CalHiDegF.ToString(Globalization.CultureInfo.InvariantCulture), "CALIBRATED")
                         End If
                     Case DeviceType.SITPressure, DeviceType.USBPress
-                        Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalHiPSIG), CInt(DGauge.ProcessUnits), sngRngNum)).ToString(Globalization.CultureInfo.InvariantCulture), "CALIBRATED")
+                        Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalHiPSIG), CInt(DGauge.ProcessUnits), RangeUnits)).ToString(Globalization.CultureInfo.InvariantCulture), "CALIBRATED")
                 End Select
                 _serialPort.Close()
                 Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -458,8 +458,8 @@ Partial Public Class CalibrationWizardForm
         cboAnalogAlarmMode.Items.Clear()
         Select Case DGauge.Type
             Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.CoaxTC, DeviceType.USBTC
-                For Temp = 0 To DTGUnits.Length - 1
-                    cboUnits.Items.Add(DTGUnits(Temp))
+                For Units = 0 To DTGUnits.Length - 1
+                    cboUnits.Items.Add(DTGUnits(Units))
                 Next
                 ' Val returns 0 for text that is not numeric, which selects the first unit. An
                 ' index past the end of the list throws.
@@ -470,10 +470,10 @@ Partial Public Class CalibrationWizardForm
                 cboAnalogAlarmMode.Items.Add("Rising or Falling Temp")
                 Me.gbSensorOptions.Visible = True
             Case DeviceType.SITPressure, DeviceType.USBPress
-                For Temp = 0 To DPGUnits.Length - 1
+                For Units = 0 To DPGUnits.Length - 1
                     ' Each unit is suffixed with the last character of Range, so an empty Range
                     ' throws here.
-                    cboUnits.Items.Add(DPGUnits(Temp) & " " & DGauge.Range.Substring(DGauge.Range.Length - 1))
+                    cboUnits.Items.Add(DPGUnits(Units) & " " & DGauge.Range.Substring(DGauge.Range.Length - 1))
                 Next
                 If DGauge.CustomEnable = "0" Then
                     cboUnits.SelectedIndex = CInt(Val(DGauge.ProcessUnits))
@@ -572,13 +572,13 @@ Partial Public Class CalibrationWizardForm
         cboSampleRate.Items.AddRange(SampleRateList.ToArray)
         Dim SampleRateDict As New Dictionary(Of String, Integer)
 
-        Dim sr2 As Integer
-        For Each s1 In SampleRateList
+        Dim Key As Integer
+        For Each SampleRate In SampleRateList
             ' Each key is the rate times 8, rounded by CInt: 0.5 gives "4", 1 gives "8" and 30
             ' gives "240". Keys must stay unique or Add throws, so a new rate must not round onto
             ' an existing key.
-            sr2 = CInt(Val(s1) * 8)
-            SampleRateDict.Add(sr2.ToString, SampleRateList.IndexOf(s1))
+            Key = CInt(Val(SampleRate) * 8)
+            SampleRateDict.Add(Key.ToString, SampleRateList.IndexOf(SampleRate))
         Next
 
         If SampleRateDict.ContainsKey(sampleParam) Then

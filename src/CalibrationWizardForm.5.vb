@@ -264,10 +264,10 @@ Partial Public Class CalibrationWizardForm
     ''' PSIG" gives 0 and "0 to 2 BARG" gives 4. A range with no pressure unit gives 0.
     ''' </summary>
     Private Function RangeToUnits(ByVal Range As String) As Integer
-        Dim tmp As String() = Split(Range, " ")
-        If tmp.Length > 3 Then
+        Dim Words As String() = Split(Range, " ")
+        If Words.Length > 3 Then
             For Units As Integer = 0 To DPGUnits.Length - 1
-                If tmp(3).StartsWith(DPGUnits(Units), StringComparison.OrdinalIgnoreCase) Then Return Units
+                If Words(3).StartsWith(DPGUnits(Units), StringComparison.OrdinalIgnoreCase) Then Return Units
             Next
         End If
         Return 0
@@ -282,12 +282,12 @@ Partial Public Class CalibrationWizardForm
         ' Example: "0 to 100 psi" gives Low "0", High "100" and Range "0 to 100 psi". Val reads
         ' only the leading number of each word, words past the fourth are dropped, and fewer than
         ' three words clear all three values.
-        Dim tmp As String() = Split(Range, " ")
-        If tmp.Length > 2 Then
-            LowVal = Val(tmp(0))
-            HighVal = Val(tmp(2))
-            If tmp.Length > 3 Then
-                InputRange = tmp(3)
+        Dim Words As String() = Split(Range, " ")
+        If Words.Length > 2 Then
+            LowVal = Val(Words(0))
+            HighVal = Val(Words(2))
+            If Words.Length > 3 Then
+                InputRange = Words(3)
             End If
             Low = String.Format("{0:g}", LowVal)
             High = String.Format("{0:g}", HighVal)
@@ -379,18 +379,18 @@ Partial Public Class CalibrationWizardForm
 
     Private Sub parse_enq_resp(ByVal buf As String, ByRef DevID As String, ByRef FWVersion As String, _
     ByRef Output As String, ByRef Range As String)
-        Dim tmp() As String
+        Dim Lines() As String
         ' The reply is split into at most four pieces. The fourth keeps any later CR LF lines, and
         ' Trim strips line breaks at its ends.
-        tmp = Split(buf, ControlChars.CrLf, 4)
+        Lines = Split(buf, ControlChars.CrLf, 4)
         DevID = ""
         FWVersion = ""
         Output = ""
         Range = ""
-        If tmp.Length > 0 Then DevID = tmp(0).Trim
-        If tmp.Length > 1 Then FWVersion = tmp(1).Trim
-        If tmp.Length > 2 Then Output = tmp(2).Trim
-        If tmp.Length > 3 Then Range = tmp(3).Trim
+        If Lines.Length > 0 Then DevID = Lines(0).Trim
+        If Lines.Length > 1 Then FWVersion = Lines(1).Trim
+        If Lines.Length > 2 Then Output = Lines(2).Trim
+        If Lines.Length > 3 Then Range = Lines(3).Trim
     End Sub
 
     Private Function GetSettings()
@@ -636,30 +636,30 @@ Partial Public Class CalibrationWizardForm
                             'no conversion necessary
                         Case "2"
                             'convert from F to kelvin
-                            Dim AlarmSPLowValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                            Dim AlarmSPLowValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
                             ' For a Fahrenheit input this gives kelvin, e.g. 32 becomes (32 + 459.67)
                             ' / 1.8 = 273.15.
-                            Dim AlarmSPLowValF As Decimal = (((AlarmSPLowValK + 459.67) / 1.8))
-                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF, CultureInfo.InvariantCulture)
+                            Dim AlarmSPLowValK As Decimal = (((AlarmSPLowValF + 459.67) / 1.8))
+                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValK, CultureInfo.InvariantCulture)
                             'convert from F to kelvin
-                            Dim AlarmSPHighValK As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
-                            Dim AlarmSPHighValF As Decimal = (((AlarmSPHighValK + 459.67) / 1.8))
-                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValK As Decimal = (((AlarmSPHighValF + 459.67) / 1.8))
+                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValK, CultureInfo.InvariantCulture)
                             'convert the deadband from F degrees to kelvin degrees
                             Dim AlarmDeadbandValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmDeadband, CultureInfo.InvariantCulture)
-                            Dim AlarmDeadbandValC As Decimal = ((AlarmDeadbandValF / 1.8))
-                            Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValC, CultureInfo.InvariantCulture)
+                            Dim AlarmDeadbandValK As Decimal = ((AlarmDeadbandValF / 1.8))
+                            Me.DGauge.AlarmDeadband = Convert.ToString(AlarmDeadbandValK, CultureInfo.InvariantCulture)
                         Case "3"
                             'convert from F to rankine
-                            Dim AlarmSPLowValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
+                            Dim AlarmSPLowValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPLow, CultureInfo.InvariantCulture)
                             ' Adding 459.67 turns Fahrenheit into Rankine, e.g. 32 becomes 491.67. The
                             ' deadband is left as is because both scales use degrees of the same size.
-                            Dim AlarmSPLowValF As Decimal = (AlarmSPLowValR + 459.67)
-                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValF, CultureInfo.InvariantCulture)
+                            Dim AlarmSPLowValR As Decimal = (AlarmSPLowValF + 459.67)
+                            Me.DGauge.AlarmSPLow = Convert.ToString(AlarmSPLowValR, CultureInfo.InvariantCulture)
                             'convert from F to rankine
-                            Dim AlarmSPHighValR As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
-                            Dim AlarmSPHighValF As Decimal = (AlarmSPHighValR + 459.67)
-                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValF, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValF As Decimal = Convert.ToDecimal(Me.DGauge.AlarmSPHigh, CultureInfo.InvariantCulture)
+                            Dim AlarmSPHighValR As Decimal = (AlarmSPHighValF + 459.67)
+                            Me.DGauge.AlarmSPHigh = Convert.ToString(AlarmSPHighValR, CultureInfo.InvariantCulture)
                     End Select
                 Case DPG4091, DPG4091W
                     'Complicated process of compensating for past mistakes:

@@ -9,7 +9,7 @@ Partial Public Class CalibrationWizardForm
 
 #Region " Alarm Tab Event Handlers "
 
-    ' I assume this procedure handles the alarm deadband
+    ' Works out the alarm deadband from the spin box and keeps it for the gauge.
     Private Sub PerformDeadbandChange()
         ' Deadband is stored as a percentage of full scale. For example, 2.5 with RangeHigh 100
         ' gives 2.5 in sensor units. RangeHigh must parse as a number.
@@ -161,7 +161,7 @@ Partial Public Class CalibrationWizardForm
         End If
     End Sub
 
-    '  This set of procedures probably handles the calculations on the form
+    '  The calculator's results follow its two text boxes.
     Private Sub txtVMA2Unit_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtVMA2Unit.TextChanged
         If FormLoaded Then
             UpdateCalculator()
@@ -459,9 +459,9 @@ Partial Public Class CalibrationWizardForm
         Dim SLADC As Decimal = 0
         Dim SHADC As Decimal = 0
         Dim units As String = ""
-        Dim str2 As String = ""
-        Dim numstring As String = ""
-        Dim numstring2 As String = ""
+        Dim Equation As String = ""
+        Dim SlopeFormat As String = ""
+        Dim InterceptFormat As String = ""
 
         Select Case DGauge.OutputMode
             Case "0" '4-20 mA manually load appropriate transfer curve
@@ -492,12 +492,12 @@ Partial Public Class CalibrationWizardForm
 
         ' Notation is "E" or "F" and the spin box supplies the precision, giving e.g. "{0:F2}" or
         ' "{0:E3}".
-        numstring = "{0:" + Notation + updnDecPlacesXfer.Value.ToString + "}"
-        numstring2 = "{3:" + Notation + updnDecPlacesXfer.Value.ToString + "}"
+        SlopeFormat = "{0:" + Notation + updnDecPlacesXfer.Value.ToString + "}"
+        InterceptFormat = "{3:" + Notation + updnDecPlacesXfer.Value.ToString + "}"
 
         ' The section format {2:+;–;+} prints only the sign of the intercept, with plus for zero,
         ' and argument 3 prints its magnitude, e.g. "psi = 6.25 × mA – 25.00".
-        str2 = " = " + numstring + " × {1} {2:+;–;+} " + numstring2
+        Equation = " = " + SlopeFormat + " × {1} {2:+;–;+} " + InterceptFormat
         ' Slope maps the output signal to process units. For 4-20 mA with a scale of 0 to 100 psi,
         ' Slope = 100/16 = 6.25 and Intercept = 100 − 6.25×20 = −25, so 12 mA reads 50 psi.
         Slope = (SHValue - SLValue) / (SHADC - SLADC)
@@ -508,8 +508,8 @@ Partial Public Class CalibrationWizardForm
         AltScaleSlope = 1 / Slope
         AltScaleIntercept = SHADC - (AltScaleSlope * SHValue)
 
-        lblVMA2Unit.Text = lblSHUnits.Text + String.Format(str2, Slope, units, Intercept, Math.Abs(Intercept))
-        lblUnit2VMA.Text = units + String.Format(str2, AltScaleSlope, lblSHUnits.Text, AltScaleIntercept, Math.Abs(AltScaleIntercept))
+        lblVMA2Unit.Text = lblSHUnits.Text + String.Format(Equation, Slope, units, Intercept, Math.Abs(Intercept))
+        lblUnit2VMA.Text = units + String.Format(Equation, AltScaleSlope, lblSHUnits.Text, AltScaleIntercept, Math.Abs(AltScaleIntercept))
         UpdateCalculator()
     End Sub
 
@@ -736,12 +736,12 @@ Public Class DPG409UnitConvert
         If (fromUnits < NumUnits) Then
             ' input is the current slope of the staging function.
             ' Use conversion to temporarily get input into sensor units.
-            Dim TEMP As Single = 0.0
+            Dim SensorValue As Single = 0.0
             ' SensorUnits is used as a table index.
-            TEMP = ConvertUnits(input, fromUnits, SensorUnits)
+            SensorValue = ConvertUnits(input, fromUnits, SensorUnits)
 
             ' Convert the input to the custom factor so slope is recalculated in custom units.
-            output = TEMP * conversionFactor
+            output = SensorValue * conversionFactor
         End If
         Return output
     End Function
