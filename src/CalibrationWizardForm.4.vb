@@ -32,7 +32,7 @@ Partial Public Class CalibrationWizardForm
         updnLowPoint.Maximum = 999999
         updnLowPoint.Minimum = -999999
         Select Case DGauge.Type
-            Case DeviceType.SITPressure, DeviceType.USBPress
+            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                 updnHighPoint.DecimalPlaces = 3
                 updnLowPoint.DecimalPlaces = 3
                 ' Pressure points use 3 decimals and temperature points use 1.
@@ -45,11 +45,11 @@ Partial Public Class CalibrationWizardForm
                 updnLowPoint.DecimalPlaces = 1
         End Select
         Select Case DGauge.Type
-            Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392
+            Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS
                 SensorName = "RTD Probe"
-            Case DeviceType.CoaxTC, DeviceType.USBTC
+            Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                 SensorName = "Thermocouple Probe"
-            Case DeviceType.SITPressure, DeviceType.USBPress
+            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                 If DGauge.CustomEnable = "0" Then
                     SensorName = DPGUnits(CInt(DGauge.ProcessUnits))
                 Else
@@ -72,9 +72,9 @@ Partial Public Class CalibrationWizardForm
                 pnlCalChoice.Visible = True
                 gbCalibrate.Visible = True
                 Select Case DGauge.Type
-                    Case DeviceType.CoaxTC, DeviceType.CoaxRTD392, DeviceType.CoaxRTD385, DeviceType.USBTC
+                    Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_ADC_WIRELESS
                         Select Case DGauge.ProcessUnits
-                            Case DeviceProcessUnits.degC, DeviceProcessUnits.degCDMA
+                            Case DeviceProcessUnits.degC, DeviceProcessUnits.degK
                                 CalUnits = "°C"
                                 lblUnitHCPL.Text = "°C"
                                 lblUnitLCPL.Text = "°C"
@@ -84,7 +84,7 @@ Partial Public Class CalibrationWizardForm
                                 lblUnitLCPL.Text = "°F"
                         End Select
                         Quantity = "temperature"
-                    Case DeviceType.SITPressure, DeviceType.USBPress
+                    Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                         If DGauge.CustomEnable = "1" Then
                             CalUnits = DGauge.CustomText
                         Else
@@ -170,13 +170,13 @@ Partial Public Class CalibrationWizardForm
                         ShowStepTitle("Two Point Calibration (Low Point)")
 
                         Select Case DGauge.Type
-                            Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392
+                            Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS
                                 lblDescription.Text = "Expose RTD Probe to " & updnLowPoint.Value.ToString & " " & lblUnitLCPL.Text & ", allow temperature" & _
                                                   " to stabilize, then click Next to continue."
-                            Case DeviceType.CoaxTC, DeviceType.USBTC
+                            Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                                 lblDescription.Text = "Expose Thermocouple Probe to " & updnLowPoint.Value.ToString & " " & lblUnitLCPL.Text & ", allow temperature" & _
                                                   " to stabilize, then click Next to continue."
-                            Case DeviceType.SITPressure, DeviceType.USBPress
+                            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                                 lblDescription.Text = "Apply " & updnLowPoint.Value.ToString & " " & lblUnitLCPL.Text & " to the pressure sensor, then click" & _
                                                   " Next to continue."
                         End Select
@@ -203,7 +203,7 @@ Partial Public Class CalibrationWizardForm
                 _serialPort.Open()
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                 Select Case DGauge.Type
-                    Case DeviceType.CoaxTC, DeviceType.CoaxRTD392, DeviceType.CoaxRTD385, DeviceType.USBTC
+                    Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_ADC_WIRELESS
                         If CalUnitNum = 0 Then
                             ' Invariant culture makes the decimal separator '.' whatever the PC's
                             ' regional settings. CalUnitNum 0 sends Celsius, any other value sends
@@ -212,7 +212,7 @@ Partial Public Class CalibrationWizardForm
                         Else
                             Call PSoC_Cal_Command(CalLoDegF.ToString(Globalization.CultureInfo.InvariantCulture), ":")
                         End If
-                    Case DeviceType.SITPressure, DeviceType.USBPress
+                    Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                         ' The pressure point is passed through ConvertUnits with the process units
                         ' and the range index before it is sent.
                         Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalLoPSIG), CInt(DGauge.ProcessUnits), RangeUnits)).ToString(Globalization.CultureInfo.InvariantCulture), ":")
@@ -224,13 +224,13 @@ Partial Public Class CalibrationWizardForm
                 ShowStepTitle("Two Point Calibration (High Point)")
 
                 Select Case DGauge.Type
-                    Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392
+                    Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS
                         lblDescription.Text = "Expose RTD Probe to " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & ", allow temperature" & _
                                               " to stabilize, then click Next to continue."
-                    Case DeviceType.CoaxTC, DeviceType.USBTC
+                    Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                         lblDescription.Text = "Expose Thermocouple Probe to " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & ", allow temperature" & _
                                               " to stabilize, then click Next to continue."
-                    Case DeviceType.SITPressure, DeviceType.USBPress
+                    Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                         lblDescription.Text = "Apply " & updnHighPoint.Value.ToString & " " & lblUnitHCPL.Text & " to the pressure sensor, then click" & _
                                               " Next to continue."
                 End Select
@@ -238,7 +238,7 @@ Partial Public Class CalibrationWizardForm
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
                 _serialPort.Open()
                 Select Case DGauge.Type
-                    Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.CoaxTC, DeviceType.USBTC
+                    Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                         If CalUnitNum = 0 Then
                             ' The high point completes the sequence, so the reader waits for
                             ' "CALIBRATED" instead of ":".
@@ -246,7 +246,7 @@ Partial Public Class CalibrationWizardForm
                         Else
                             Call PSoC_Cal_Command(CalHiDegF.ToString(Globalization.CultureInfo.InvariantCulture), "CALIBRATED")
                         End If
-                    Case DeviceType.SITPressure, DeviceType.USBPress
+                    Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                         Call PSoC_Cal_Command(CDec(DPG409UnitConvert.ConvertUnits(CSng(CalHiPSIG), CInt(DGauge.ProcessUnits), RangeUnits)).ToString(Globalization.CultureInfo.InvariantCulture), "CALIBRATED")
                 End Select
                 _serialPort.Close()
@@ -265,9 +265,9 @@ Partial Public Class CalibrationWizardForm
     ''' </summary>
     Private Sub RefreshCalLabels()
         Select Case DGauge.Type
-            Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.CoaxTC, DeviceType.USBTC
+            Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                 Select Case DGauge.ProcessUnits
-                    Case DeviceProcessUnits.degC, DeviceProcessUnits.degCDMA
+                    Case DeviceProcessUnits.degC, DeviceProcessUnits.degK
                         CalUnits = "°C"
                     Case Else
                         CalUnits = "°F"
@@ -299,7 +299,7 @@ Partial Public Class CalibrationWizardForm
                 ' The resistance is shown with two decimals after the unit.
                 lblUnitLCPL.Text = CalUnits & String.Format("  ({0:f2} Ohms)", CalLoOhms)
                 lblUnitHCPL.Text = CalUnits & String.Format("  ({0:f2} Ohms)", CalHiOhms)
-            Case DeviceType.SITPressure, DeviceType.USBPress
+            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                 If DGauge.CustomEnable = "0" Then
                     CalUnits = DPGUnits(CInt(DGauge.ProcessUnits))
                 Else
@@ -387,7 +387,7 @@ Partial Public Class CalibrationWizardForm
         End Select
 
         Select Case DGauge.Type
-            Case DeviceType.CoaxTC, DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.USBTC
+            Case GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_ADC_WIRELESS
 
                 Select Case DGauge.ShowDecimalPoint
                     Case "0"
@@ -402,7 +402,7 @@ Partial Public Class CalibrationWizardForm
                 updnCustomFactor.Visible = False
                 lblCustomConvFactorL.Visible = False
                 chkCustom.Visible = False
-            Case DeviceType.SITPressure, DeviceType.USBPress
+            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
 
                 chkShowDecimalPoint.Visible = False
                 lblDecPlacesLCDL.Visible = False
@@ -457,7 +457,7 @@ Partial Public Class CalibrationWizardForm
         cboUnits.Items.Clear()
         cboAnalogAlarmMode.Items.Clear()
         Select Case DGauge.Type
-            Case DeviceType.CoaxRTD385, DeviceType.CoaxRTD392, DeviceType.CoaxTC, DeviceType.USBTC
+            Case GaugeTypes.MODBUS_RTD, GaugeTypes.MODBUS_RTD_WIRELESS, GaugeTypes.MODBUS_ADC, GaugeTypes.MODBUS_ADC_WIRELESS
                 For Units = 0 To DTGUnits.Length - 1
                     cboUnits.Items.Add(DTGUnits(Units))
                 Next
@@ -469,7 +469,7 @@ Partial Public Class CalibrationWizardForm
                 cboAnalogAlarmMode.Items.Add("Falling Temperature")
                 cboAnalogAlarmMode.Items.Add("Rising or Falling Temp")
                 Me.gbSensorOptions.Visible = True
-            Case DeviceType.SITPressure, DeviceType.USBPress
+            Case GaugeTypes.PROC, GaugeTypes.PROC_WIRELESS
                 For Units = 0 To DPGUnits.Length - 1
                     ' Each unit is suffixed with the last character of Range, so an empty Range
                     ' throws here.
@@ -506,7 +506,7 @@ Partial Public Class CalibrationWizardForm
         AnalogSetpointLowNumeric.Value = CDec(Val(DGauge.AlarmSPLow))
 
         ' Show the alarm deadband in display units.
-        If DGauge.Type = DeviceType.SITPressure Or DGauge.Type = DeviceType.USBPress Then
+        If DGauge.Type = GaugeTypes.PROC Or DGauge.Type = GaugeTypes.PROC_WIRELESS Then
             Dim dDeadband As Double
             dDeadband = Val(DGauge.AlarmDeadband)
             ' If the custom checkbox is set, convert to display units
@@ -552,7 +552,7 @@ Partial Public Class CalibrationWizardForm
         ' critical to the parameter setting, they should be defined in the same subroutine.
 
         Dim SampleRateList As New List(Of String)
-        If DGauge.Type = DeviceType.SITPressure Or DGauge.Type = DeviceType.USBPress Then
+        If DGauge.Type = GaugeTypes.PROC Or DGauge.Type = GaugeTypes.PROC_WIRELESS Then
             ' Pressure gauges list 0.382 instead of 0.375. Both give key "3" (0.382 × 8 = 3.056,
             ' rounded to 3), so the device parameter is the same for either type.
             SampleRateList.Add("0.382")

@@ -630,23 +630,11 @@ Partial Public Class CalibrationWizardForm
     End Enum
 
     ''' <summary>
-    ''' The same DGauge.Type numbers by probe: two RTD, two thermocouple and two pressure types.
-    ''' </summary>
-    Public Enum DeviceType As Integer
-        CoaxRTD385 = 1
-        CoaxRTD392 = 2
-        CoaxTC = 3
-        USBTC = 4
-        SITPressure = 5
-        USBPress = 6
-    End Enum
-
-    ''' <summary>
     ''' The temperature ProcessUnits that send Celsius values: °C and kelvin.
     ''' </summary>
     Public Enum DeviceProcessUnits As Integer
         degC = 0
-        degCDMA = 2
+        degK = 2
     End Enum
 
     ''' <summary>
