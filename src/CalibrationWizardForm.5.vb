@@ -12,7 +12,6 @@ Partial Public Class CalibrationWizardForm
 #End Region
 
     Private Function EstablishLink() As Boolean
-        Dim Port_Counter As Single
         Dim Port_Count As Single
         Dim Port_Num As Single
         Dim Result As Boolean
@@ -146,13 +145,9 @@ Partial Public Class CalibrationWizardForm
     End Function
 
     Private Function modem_command_get(ByVal Cmd As String, ByRef Response As String, ByRef RecError As String) As Boolean
-        Dim CmdLen As Integer
-        Dim ResponseLen As Integer
         Dim buf As String = ""
         modem_command_get = True
         _serialPort.DiscardInBuffer()
-        CmdLen = Cmd.Length
-        ResponseLen = Cmd.Length
         ' "+++" is sent without a trailing carriage return; every other command gets one.
         If (Cmd = "+++") Then
             _serialPort.Write(Cmd)
@@ -172,13 +167,9 @@ Partial Public Class CalibrationWizardForm
     End Function
 
     Private Function modem_command_set(ByVal Cmd As String, ByVal SetVal As String, ByRef RecError As String) As Boolean
-        Dim CmdLen As Integer
-        Dim ResponseLen As Integer
         modem_command_set = True
         _serialPort.DiscardInBuffer()
         If SetVal <> "" Then Cmd = Cmd + " "
-        CmdLen = Cmd.Length + SetVal.Length
-        ResponseLen = Cmd.Length + SetVal.Length
         If (Cmd = "+++") Then
             _serialPort.Write(Cmd)
         Else
@@ -193,30 +184,22 @@ Partial Public Class CalibrationWizardForm
     End Function
 
     Private Function PSoC_command_get(ByVal Cmd As String, ByRef Response As String, ByRef RecError As String) As Boolean
-        Dim CmdLen As Integer
-        Dim ResponseLen As Integer
         Dim buf As String = ""
         PSoC_command_get = True
         _serialPort.DiscardInBuffer()
-        CmdLen = Cmd.Length
-        ResponseLen = Cmd.Length
         _serialPort.Write(Cmd + ControlChars.Cr)
         ' Gauge replies end in CR LF, while modem replies end in CR only.
         buf = get_sp_response(5000, ControlChars.Cr + ControlChars.Lf).Trim
-        Response = buf.Trim
+        Response = buf
         ' RecError is set even on success, so callers must check the return value before using it.
         RecError = "End device failed to respond to " + Cmd + "."
         If buf.Length = 0 Then PSoC_command_get = False
     End Function
 
     Private Function PSoC_command_set(ByVal Cmd As String, ByVal SetVal As String, ByRef RecError As String) As Boolean
-        Dim CmdLen As Integer
-        Dim ResponseLen As Integer
         PSoC_command_set = True
         _serialPort.DiscardInBuffer()
         If SetVal <> "" Then Cmd = Cmd + " "
-        CmdLen = Cmd.Length + SetVal.Length
-        ResponseLen = Cmd.Length + SetVal.Length
         _serialPort.Write(Cmd + SetVal + ControlChars.Cr)
         If Not get_sp_response(5000, "OK" + ControlChars.Cr).Trim.Contains("OK") Then
             ' The error text names the command without its value.

@@ -18,7 +18,7 @@ Partial Public Class CalibrationWizardForm
         If FormLoaded Then
             If DGauge.Type = DPG4091 Or DGauge.Type = DPG4091W Then
                 ' Get current Deadband
-                Deadband = Convert.ToDecimal(updnAADBand.Value, CultureInfo.InvariantCulture) / 100.0 * Convert.ToDecimal(DGauge.RangeHigh, CultureInfo.InvariantCulture)
+                Deadband = updnAADBand.Value / 100.0 * Convert.ToDecimal(DGauge.RangeHigh, CultureInfo.InvariantCulture)
 
                 ' Regular Deadband if NOT custom
                 If DGauge.CustomEnable Then
@@ -193,15 +193,14 @@ Partial Public Class CalibrationWizardForm
 #Region " Custom and related event handlers "
 
     Private Sub DisplayDeadband(ByVal value As Single)
-        Dim tempStr As String = ""
-        tempStr = Convert.ToString(value, CultureInfo.InvariantCulture)
+        Dim DeadbandText As String = Convert.ToString(value, CultureInfo.InvariantCulture)
         ' While loading, the stored device value is shown and left untouched. Otherwise the new
         ' value is displayed and written back.
         If IsLoadingControls Then
-            lblDB.Text = DGauge.AlarmDeadband.ToString
+            lblDB.Text = DGauge.AlarmDeadband
         Else
-            lblDB.Text = tempStr
-            DGauge.AlarmDeadband = tempStr
+            lblDB.Text = DeadbandText
+            DGauge.AlarmDeadband = DeadbandText
         End If
 
         lblDBUnits.Top = lblDB.Top
@@ -243,8 +242,7 @@ Partial Public Class CalibrationWizardForm
                     " to custom units?", MsgBoxStyle.YesNo, "Unit Conversion") = MsgBoxResult.Yes Then
 
                     UnitConversionFlag = True
-                    Dim CustomFactor As Single = 0
-                    CustomFactor = Convert.ToSingle(updnCustomFactor.Value, CultureInfo.InvariantCulture)
+                    Dim CustomFactor As Single = Convert.ToSingle(updnCustomFactor.Value, CultureInfo.InvariantCulture)
                     ' Each value goes from FromUnits into sensor units and is then multiplied by
                     ' the factor. For example, 1 bar with a PSI sensor and factor 2 gives 14.504 ×
                     ' 2 = 29.008.
@@ -252,11 +250,10 @@ Partial Public Class CalibrationWizardForm
                     SensorHighNumeric.Value = DPG409UnitConvert.ConvertToCustomUnits(SensorHighNumeric.Value, FromUnits, CustomFactor, OldUnits)
                     AnalogSetpointLowNumeric.Value = DPG409UnitConvert.ConvertToCustomUnits(AnalogSetpointLowNumeric.Value, FromUnits, CustomFactor, OldUnits)
                     updnAASPHigh.Value = DPG409UnitConvert.ConvertToCustomUnits(updnAASPHigh.Value, FromUnits, CustomFactor, OldUnits)
-                    Dim Deadband As Single = 0
                     ' The deadband is read from its label, which holds the absolute value in
                     ' units, while the spin box holds a percentage. The label text is parsed with
                     ' invariant culture.
-                    Deadband = DPG409UnitConvert.ConvertToCustomUnits(Convert.ToSingle(lblDB.Text, CultureInfo.InvariantCulture), FromUnits, CustomFactor, OldUnits)
+                    Dim Deadband As Single = DPG409UnitConvert.ConvertToCustomUnits(Convert.ToSingle(lblDB.Text, CultureInfo.InvariantCulture), FromUnits, CustomFactor, OldUnits)
                     DisplayDeadband(Deadband)
                     UnitConversionFlag = False
                 End If
@@ -287,16 +284,14 @@ Partial Public Class CalibrationWizardForm
                 If MsgBox("Convert output scaling and alarm values from custom units to " & DPGUnits(FromUnits) & _
                     "?", MsgBoxStyle.YesNo, "Unit Conversion") = MsgBoxResult.Yes Then
                     UnitConversionFlag = True
-                    Dim CustomFactor As Single = 0
-                    CustomFactor = Convert.ToSingle(updnCustomFactor.Value, CultureInfo.InvariantCulture)
+                    Dim CustomFactor As Single = Convert.ToSingle(updnCustomFactor.Value, CultureInfo.InvariantCulture)
                     ' This is the inverse of the forward conversion: divide by the factor, then
                     ' convert from sensor units to FromUnits.
                     SensorLowNumeric.Value = DPG409UnitConvert.ConvertFromCustomUnits(SensorLowNumeric.Value, FromUnits, CustomFactor, OldUnits)
                     SensorHighNumeric.Value = DPG409UnitConvert.ConvertFromCustomUnits(SensorHighNumeric.Value, FromUnits, CustomFactor, OldUnits)
                     AnalogSetpointLowNumeric.Value = DPG409UnitConvert.ConvertFromCustomUnits(AnalogSetpointLowNumeric.Value, FromUnits, CustomFactor, OldUnits)
                     updnAASPHigh.Value = DPG409UnitConvert.ConvertFromCustomUnits(updnAASPHigh.Value, FromUnits, CustomFactor, OldUnits)
-                    Dim Deadband As Single = 0
-                    Deadband = DPG409UnitConvert.ConvertFromCustomUnits(Convert.ToSingle(lblDB.Text, CultureInfo.InvariantCulture), FromUnits, CustomFactor, OldUnits)
+                    Dim Deadband As Single = DPG409UnitConvert.ConvertFromCustomUnits(Convert.ToSingle(lblDB.Text, CultureInfo.InvariantCulture), FromUnits, CustomFactor, OldUnits)
                     DisplayDeadband(Deadband)
                     UnitConversionFlag = False
                 End If
@@ -719,14 +714,13 @@ Public Class DPG409UnitConvert
     End Function
 
     Public Shared Function ConvertToCustomUnits(ByVal input As Single, ByVal fromUnits As Integer, _
-                            ByVal conversionFactor As Single, ByVal SensorUnits As Single) As Single
+                            ByVal conversionFactor As Single, ByVal SensorUnits As Integer) As Single
         Dim output As Single = 0.0
         If (fromUnits < NumUnits) Then
             ' input is the current slope of the staging function.
             ' Use conversion to temporarily get input into sensor units.
-            Dim SensorValue As Single = 0.0
             ' SensorUnits is used as a table index.
-            SensorValue = ConvertUnits(input, fromUnits, SensorUnits)
+            Dim SensorValue As Single = ConvertUnits(input, fromUnits, SensorUnits)
 
             ' Convert the input to the custom factor so slope is recalculated in custom units.
             output = SensorValue * conversionFactor
@@ -735,7 +729,7 @@ Public Class DPG409UnitConvert
     End Function
 
     Public Shared Function ConvertFromCustomUnits(ByVal input As Single, ByVal toUnits As Integer, _
-                            ByVal conversionFactor As Single, ByVal SensorUnits As Single) As Single
+                            ByVal conversionFactor As Single, ByVal SensorUnits As Integer) As Single
         Dim output As Single = 0.0
         If (toUnits < NumUnits) Then
             ' input is the current slope of the staging function in custom units.
