@@ -82,12 +82,12 @@ Partial Public Class CalibrationWizardForm
         _serialPort.DataBits = 8
         ' Along with 8 data bits the line uses one stop bit, no parity, no handshake, RTS and DTR
         ' off, and 9600 baud. Both ends of the link need the same settings.
-        _serialPort.StopBits = 1
-        _serialPort.Parity = 0
+        _serialPort.StopBits = StopBits.One
+        _serialPort.Parity = Parity.None
         _serialPort.ReadBufferSize = 4096
-        _serialPort.RtsEnable = 0
-        _serialPort.DtrEnable = 0
-        _serialPort.Handshake = 0
+        _serialPort.RtsEnable = False
+        _serialPort.DtrEnable = False
+        _serialPort.Handshake = Handshake.None
         _serialPort.BaudRate = 9600
         ' ISO-8859-1 maps every byte from 0 to 255 to one character and back, so bytes above 127
         ' pass through string reads and writes unchanged.
